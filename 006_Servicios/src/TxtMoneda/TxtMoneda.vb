@@ -1,0 +1,59 @@
+Imports System.ComponentModel
+Imports System.Globalization
+
+
+Namespace Global.TxtMoneda
+
+    ''' <summary>
+    ''' Text box for an amount. TextoSQL shows a value with TxtMonedaDecimales decimals;
+    ''' TxtMonedaBase gives the amount of the text in the form SQL takes (point for decimals, no
+    ''' thousands separator), "0" when the text is no number.
+    ''' </summary>
+    Public Class TxtMoneda
+        Inherits TextBox
+
+        Private mDecimales As Integer
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal container As IContainer)
+            MyBase.New()
+            container.Add(Me)
+        End Sub
+
+        Public Property TxtMonedaDecimales() As Integer
+            Get
+                Return mDecimales
+            End Get
+            Set(ByVal value As Integer)
+                mDecimales = value
+            End Set
+        End Property
+
+        Public Property TxtMonedaBase() As String
+            Get
+                If IsNumeric(Text) Then Return CDec(Text).ToString(CultureInfo.InvariantCulture)
+                Return "0"
+            End Get
+            Set(ByVal value As String)
+                TextoSQL(value)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' Shows valor (a number, or its text) with TxtMonedaDecimales decimals; anything that is
+        ''' no number (Nothing, DBNull, "") leaves the box empty.
+        ''' </summary>
+        Public Sub TextoSQL(ByVal valor As Object)
+            If valor Is Nothing OrElse IsDBNull(valor) OrElse Not IsNumeric(valor) Then
+                Text = ""
+            Else
+                Text = FormatNumber(CDec(valor), mDecimales)
+            End If
+        End Sub
+
+    End Class
+
+End Namespace
