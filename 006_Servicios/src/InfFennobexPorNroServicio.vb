@@ -308,7 +308,7 @@ Public Class InfFennobexPorNroServicio : Inherits System.Windows.Forms.Form
         If Me.FlatCheckBox1.Checked Then titulos = 1 Else titulos = 0
 
         Ver = New VerInformes
-        reporte = New InfServicioFennobex
+        reporte = New Reportes.InfServicioFennobex
         ' The raw box texts and the built condition are both passed on. empInicio and empFin are
         ' always 1 here, and titulos is 1 when titles repeat on every page, 0 otherwise.
         reporte.SetDataSource(informe.InfPorNroServicioFennobex(Me.TextBox5.Text, Me.TextBox6.Text, empInicio, empFin, condicion, titulos))

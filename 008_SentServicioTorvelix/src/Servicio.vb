@@ -482,4 +482,390 @@ sql = " DECLARE @EMPRE NUMERIC(9), @SUCU NUMERIC(9), @MONEDAVENTA NUMERIC(9) " &
 
 
 
+    ''' <summary>
+    ''' Saves a new service: the header, its equipment lines, the serials installed, the extra
+    ''' material and the equipment withdrawn, all in one transaction. A service number that is no
+    ''' number (Val = 0) is taken from DETPC for this branch, voucher type and IP, skipping numbers
+    ''' already used, and DETPC keeps the last one given.
+    ''' </summary>
+    Public Function Insertar(ByVal codTecnico As Long, ByVal codOrdenTrabajo As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal codSucursal As Long, ByVal codMoneda As Long, ByVal codComprobante As Long, ByVal fechaServicio As Date, ByVal codProducto As Long, ByVal conforme As String, ByVal fechaConformidad As Date, ByVal certificador As String, ByVal instaladora As String, ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal detalle As DataTable, ByVal material As DataTable, ByVal retirados As DataTable, ByVal ip As String, ByVal indoor As DataTable, ByVal indoorRetirados As DataTable, ByVal viatico As String, ByVal nroCuenta As String, ByVal numServicio As String, ByVal codTecnicoDeposito As Long, ByVal observacion As String) As Boolean
+
+        ser.Abrir(sqlc)
+        myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, "InsertarServicio")
+        cmd.Connection = sqlc
+        cmd.Transaction = myTrans
+
+        Dim cod As Long
+        Dim num As String = ""
+        Try
+            sql = ""
+            sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMERO AS NUMERIC(18), @CODIGO AS NUMERIC(18) " & vbCrLf & _
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODSERVICIO), 0) + 1 FROM SERVICIOANTELL) " & vbCrLf
+            If Val(numServicio) = 0 Then
+                sql = sql & "SET @CONDICION = 10 " & vbCrLf & _
+                  "SET @NUMERO = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codEmpresa & " AND D.CODSUCURSAL = " & codSucursal & " AND D.IP = @IP AND D.CODCOMPROBANTE = " & codComprobante & ") " & vbCrLf & _
+                  "WHILE @CONDICION = 10 " & vbCrLf & _
+                  "	BEGIN " & vbCrLf & _
+                  "		SELECT @EXISTE=ISNULL(MAX(CODSERVICIO),0) FROM SERVICIOANTELL WHERE NUMSERVICIO = @NUMERO AND CODEMPRESA = " & codEmpresa & " " & vbCrLf & _
+                  "		IF @EXISTE = 0 " & vbCrLf & _
+                  "			SET @CONDICION = 20 " & vbCrLf & _
+                  "		ELSE " & vbCrLf & _
+                  "			SET @NUMERO = @NUMERO + 1 " & vbCrLf & _
+                  "	END " & vbCrLf & _
+                  "UPDATE DETPC SET ULTIMO = @NUMERO WHERE IP = @IP AND CODEMPRESA = " & codEmpresa & " AND CODSUCURSAL = " & codSucursal & " AND CODCOMPROBANTE = " & codComprobante & " " & vbCrLf
+            Else
+                sql = sql & "SET @NUMERO = @NUMSERVICIO " & vbCrLf
+            End If
+            sql = sql & "INSERT INTO SERVICIOANTELL(CODSERVICIO, CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, NUMSERVICIO, CODTECNICO, CODORDENTRABAJO, CODMONEDA, COTIZACION1, COTIZACION2, VIATICO, OBSERVACION, NOMBRECONFORMIDADCLIE, CERTIFICADOR, EMPRESAINSTALADORA, FECHASERVICIO, FECHACONFORMIDAD, NROCUENTA, CODUSUARIO, FECGRA) " & _
+                  "VALUES(@CODIGO, " & codEmpresa & ", " & codSucursal & ", " & codComprobante & ", @NUMERO, " & codTecnico & ", " & codOrdenTrabajo & ", " & codMoneda & ", @COTIZACION1, @COTIZACION2, @VIATICO, @OBSERVACION, @CONFORME, @CERTIFICADOR, @INSTALADORA, @FECHASERVICIO, @FECHACONFORMIDAD, @NROCUENTA, " & codUsuario & ", GETDATE()) " & vbCrLf & _
+                  "SELECT @CODIGO AS CODIGO, @NUMERO AS NUMERO"
+            cmd.Parameters.AddWithValue("@IP", ip & "")
+            cmd.Parameters.AddWithValue("@NUMSERVICIO", CDec(Val(numServicio)))
+            cmd.Parameters.AddWithValue("@COTIZACION1", CDec(Val(cotizacion1)))
+            cmd.Parameters.AddWithValue("@COTIZACION2", CDec(Val(cotizacion2)))
+            cmd.Parameters.AddWithValue("@VIATICO", CDec(Val(viatico)))
+            cmd.Parameters.AddWithValue("@OBSERVACION", observacion & "")
+            cmd.Parameters.AddWithValue("@CONFORME", conforme & "")
+            cmd.Parameters.AddWithValue("@CERTIFICADOR", certificador & "")
+            cmd.Parameters.AddWithValue("@INSTALADORA", instaladora & "")
+            cmd.Parameters.AddWithValue("@FECHASERVICIO", fechaServicio)
+            cmd.Parameters.AddWithValue("@FECHACONFORMIDAD", fechaConformidad)
+            cmd.Parameters.AddWithValue("@NROCUENTA", nroCuenta & "")
+            cmd.CommandText = sql
+            dr = cmd.ExecuteReader()
+            If dr.Read() Then
+                cod = CLng(dr("CODIGO"))
+                num = dr("NUMERO").ToString()
+            End If
+            dr.Close()
+            cmd.Parameters.Clear()
+
+            GrabarDetalle(cod, codEmpresa, codTecnicoDeposito, detalle, material, retirados, indoor, indoorRetirados)
+
+            auditoria.InsertarMovimiento("Servicio Torvelix", funcion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", CStr(codSucursal), codEmpresa), funcion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", CStr(codComprobante), codEmpresa) & " Técnico = " & funcion.Descripcion_Tabla("DESTECNICO", "OTTECNICO", "CODTECNICO", CStr(codTecnico), codEmpresa), num, "", "", "", CStr(fechaServicio), CStr(fechaConformidad), "", "", CStr(detalle.Rows.Count), 1, 0, 0, codUsuario, codEmpresa, cmd)
+
+            myTrans.Commit()
+            Return True
+        Catch ex As Exception
+            Try
+                If Not dr Is Nothing AndAlso Not dr.IsClosed Then dr.Close()
+                myTrans.Rollback("InsertarServicio")
+            Catch e As Exception
+                If Not (myTrans.Connection Is Nothing) Then
+                    Return False
+                End If
+            End Try
+            Return False
+        Finally
+            cmd.Parameters.Clear()
+            ser.Cerrar(sqlc)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Rewrites a saved service: the serials it held are given back first (installed ones to
+    ''' ESTADO 0, withdrawn ones to ESTADO 1), its lines are deleted, and the header and the lines
+    ''' of the screen are written again, as Insertar writes them. The number is kept as typed. The
+    ''' serial of a deleted serial row (codSerieIndoor, codSerieIndoorRet) is one of those given
+    ''' back, so it needs no step of its own.
+    ''' </summary>
+    Public Function Modificar(ByVal codigo As Long, ByVal codTecnico As Long, ByVal codOrdenTrabajo As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long, ByVal codSucursal As Long, ByVal codMoneda As Long, ByVal codComprobante As Long, ByVal numServicio As String, ByVal fechaServicio As Date, ByVal codProducto As Long, ByVal conforme As String, ByVal fechaConformidad As Date, ByVal certificador As String, ByVal instaladora As String, ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal material As DataTable, ByVal viatico As String, ByVal nroCuenta As String, ByVal codTecnicoDeposito As Long, ByVal detalle As DataTable, ByVal retirados As DataTable, ByVal indoor As DataTable, ByVal indoorRetirados As DataTable, ByVal codSerieIndoor As String, ByVal codSerieIndoorRet As String, ByVal observacion As String, ByVal codComprobanteTag As Object) As Boolean
+
+        ser.Abrir(sqlc)
+        myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, "ModificarServicio")
+        cmd.Connection = sqlc
+        cmd.Transaction = myTrans
+
+        Try
+            BorrarDetalle(codigo)
+
+            sql = ""
+            sql = "UPDATE SERVICIOANTELL SET CODSUCURSAL = " & codSucursal & ", CODCOMPROBANTE = " & codComprobante & ", NUMSERVICIO = @NUMSERVICIO, CODTECNICO = " & codTecnico & ", CODORDENTRABAJO = " & codOrdenTrabajo & ", CODMONEDA = " & codMoneda & ", " & _
+                  "COTIZACION1 = @COTIZACION1, COTIZACION2 = @COTIZACION2, VIATICO = @VIATICO, OBSERVACION = @OBSERVACION, NOMBRECONFORMIDADCLIE = @CONFORME, CERTIFICADOR = @CERTIFICADOR, EMPRESAINSTALADORA = @INSTALADORA, " & _
+                  "FECHASERVICIO = @FECHASERVICIO, FECHACONFORMIDAD = @FECHACONFORMIDAD, NROCUENTA = @NROCUENTA, CODUSUARIO = " & codUsuario & ", FECGRA = GETDATE() WHERE CODSERVICIO = " & codigo
+            cmd.Parameters.AddWithValue("@NUMSERVICIO", CDec(Val(numServicio)))
+            cmd.Parameters.AddWithValue("@COTIZACION1", CDec(Val(cotizacion1)))
+            cmd.Parameters.AddWithValue("@COTIZACION2", CDec(Val(cotizacion2)))
+            cmd.Parameters.AddWithValue("@VIATICO", CDec(Val(viatico)))
+            cmd.Parameters.AddWithValue("@OBSERVACION", observacion & "")
+            cmd.Parameters.AddWithValue("@CONFORME", conforme & "")
+            cmd.Parameters.AddWithValue("@CERTIFICADOR", certificador & "")
+            cmd.Parameters.AddWithValue("@INSTALADORA", instaladora & "")
+            cmd.Parameters.AddWithValue("@FECHASERVICIO", fechaServicio)
+            cmd.Parameters.AddWithValue("@FECHACONFORMIDAD", fechaConformidad)
+            cmd.Parameters.AddWithValue("@NROCUENTA", nroCuenta & "")
+            cmd.CommandText = sql
+            cmd.ExecuteNonQuery()
+            cmd.Parameters.Clear()
+
+            GrabarDetalle(codigo, codEmpresa, codTecnicoDeposito, detalle, material, retirados, indoor, indoorRetirados)
+
+            auditoria.InsertarMovimiento("Servicio Torvelix", funcion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", CStr(codSucursal), codEmpresa), funcion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", codComprobanteTag, codEmpresa) & " Técnico = " & funcion.Descripcion_Tabla("DESTECNICO", "OTTECNICO", "CODTECNICO", CStr(codTecnico), codEmpresa), numServicio, "", "", "", CStr(fechaServicio), CStr(fechaConformidad), "", "", CStr(detalle.Rows.Count), 0, 1, 0, codUsuario, codEmpresa, cmd)
+
+            myTrans.Commit()
+            Return True
+        Catch ex As Exception
+            Try
+                myTrans.Rollback("ModificarServicio")
+            Catch e As Exception
+                If Not (myTrans.Connection Is Nothing) Then
+                    Return False
+                End If
+            End Try
+            Return False
+        Finally
+            cmd.Parameters.Clear()
+            ser.Cerrar(sqlc)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Deletes the service and all its lines, giving its serials back as Modificar does.
+    ''' </summary>
+    Public Function Eliminar(ByVal codigo As Long, ByVal numServicio As String, ByVal fechaServicio As String, ByVal fechaConformidad As String, ByVal codTecnico As Long, ByVal detalle As DataTable, ByVal codSucursal As Long, ByVal codUsuario As Long, ByVal codEmpresa As Long) As Boolean
+
+        ser.Abrir(sqlc)
+        myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, "EliminarServicio")
+        cmd.Connection = sqlc
+        cmd.Transaction = myTrans
+
+        Try
+            BorrarDetalle(codigo)
+
+            sql = ""
+            sql = "DELETE FROM SERVICIOANTELL WHERE CODSERVICIO = " & codigo & " "
+            cmd.CommandText = sql
+            cmd.ExecuteNonQuery()
+
+            auditoria.InsertarMovimiento("Servicio Torvelix", funcion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", CStr(codSucursal), codEmpresa), "Técnico = " & funcion.Descripcion_Tabla("DESTECNICO", "OTTECNICO", "CODTECNICO", CStr(codTecnico), codEmpresa), numServicio, "", "", "", fechaServicio, fechaConformidad, "", "", CStr(detalle.Rows.Count), 0, 0, 1, codUsuario, codEmpresa, cmd)
+
+            myTrans.Commit()
+            Return True
+        Catch ex As Exception
+            Try
+                myTrans.Rollback("EliminarServicio")
+            Catch e As Exception
+                If Not (myTrans.Connection Is Nothing) Then
+                    Return False
+                End If
+            End Try
+            Return False
+        Finally
+            ser.Cerrar(sqlc)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Writes the lines of service codigo on cmd: equipment lines numbered 1..n in screen order
+    ''' (DsRecorrerDetalle sorts by that number), extra material, withdrawn equipment, and the
+    ''' serials. An installed serial (CODSERIEINDOOR, a CODEQUIPO in stock with ESTADO 0) is marked
+    ''' ESTADO 1. A withdrawn serial is found by ESN and product, or added to EQUIPOSSTOCK when the
+    ''' depot never had it, and goes back to the technician's depot with ESTADO 0. Rows deleted on
+    ''' the screen but not yet removed (RowState Deleted) are skipped.
+    ''' </summary>
+    Private Sub GrabarDetalle(ByVal codigo As Long, ByVal codEmpresa As Long, ByVal codTecnicoDeposito As Long, ByVal detalle As DataTable, ByVal material As DataTable, ByVal retirados As DataTable, ByVal indoor As DataTable, ByVal indoorRetirados As DataTable)
+        Dim n As Integer
+        Dim fila As DataRow
+
+        sql = ""
+        sql = "DECLARE @EQUIPO AS NUMERIC(18) " & vbCrLf
+        n = 0
+        For i = 0 To detalle.Rows.Count - 1
+            fila = detalle.Rows(i)
+            If fila.RowState <> DataRowState.Deleted Then
+                n = n + 1
+                sql = sql & "INSERT INTO DETALLESERVICIO(CODSERVICIO, LINEANUMERO, CODPRODUCTO, CANTIDAD, COSTO, CODEMPRESA) VALUES(" & codigo & ", " & n & ", @DPRODUCTO" & i & ", @DCANTIDAD" & i & ", @DCOSTO" & i & ", " & codEmpresa & ")" & vbCrLf
+                cmd.Parameters.AddWithValue("@DPRODUCTO" & i, CLng(Val(fila("CODPRODUCTO") & "")))
+                cmd.Parameters.AddWithValue("@DCANTIDAD" & i, CDec(fila("CANTIDAD")))
+                cmd.Parameters.AddWithValue("@DCOSTO" & i, If(IsNumeric(fila("COSTO")), CDec(fila("COSTO")), 0D))
+            End If
+        Next
+        For i = 0 To material.Rows.Count - 1
+            fila = material.Rows(i)
+            If fila.RowState <> DataRowState.Deleted Then
+                sql = sql & "INSERT INTO MATERIALADICIONAL(CODSERVICIO, CODPRODUCTO, CANTIDAD, COSTO, CODEMPRESA) VALUES(" & codigo & ", @MPRODUCTO" & i & ", @MCANTIDAD" & i & ", @MCOSTO" & i & ", " & codEmpresa & ")" & vbCrLf
+                cmd.Parameters.AddWithValue("@MPRODUCTO" & i, CLng(Val(fila("CODPRODUCTO") & "")))
+                cmd.Parameters.AddWithValue("@MCANTIDAD" & i, CDec(fila("CANTIDAD")))
+                cmd.Parameters.AddWithValue("@MCOSTO" & i, If(IsNumeric(fila("COSTO")), CDec(fila("COSTO")), 0D))
+            End If
+        Next
+        n = 0
+        For i = 0 To retirados.Rows.Count - 1
+            fila = retirados.Rows(i)
+            If fila.RowState <> DataRowState.Deleted Then
+                n = n + 1
+                sql = sql & "INSERT INTO RETIROMATERIALES(CODSERVICIO, LINEANUMERO, CODPRODUCTO, CANTIDAD, COSTO, CODEMPRESA) VALUES(" & codigo & ", " & n & ", @RPRODUCTO" & i & ", @RCANTIDAD" & i & ", @RCOSTO" & i & ", " & codEmpresa & ")" & vbCrLf
+                cmd.Parameters.AddWithValue("@RPRODUCTO" & i, CLng(Val(fila("CODPRODUCTO") & "")))
+                cmd.Parameters.AddWithValue("@RCANTIDAD" & i, CDec(fila("CANTIDAD")))
+                cmd.Parameters.AddWithValue("@RCOSTO" & i, If(IsNumeric(fila("COSTO")), CDec(fila("COSTO")), 0D))
+            End If
+        Next
+        For i = 0 To indoor.Rows.Count - 1
+            fila = indoor.Rows(i)
+            If fila.RowState <> DataRowState.Deleted Then
+                sql = sql & "INSERT INTO SERVICIOANTELLSUBDETALLE(CODSERVICIO, CODPRODUCTO, CODEQUIPO, CODEMPRESA) VALUES(" & codigo & ", @IPRODUCTO" & i & ", @IEQUIPO" & i & ", " & codEmpresa & ")" & vbCrLf & _
+                            "UPDATE EQUIPOSSTOCK SET ESTADO = 1 WHERE CODEQUIPO = @IEQUIPO" & i & vbCrLf
+                cmd.Parameters.AddWithValue("@IPRODUCTO" & i, CLng(Val(fila("CODPRODUCTO") & "")))
+                cmd.Parameters.AddWithValue("@IEQUIPO" & i, CLng(Val(fila("CODSERIEINDOOR") & "")))
+            End If
+        Next
+        For i = 0 To indoorRetirados.Rows.Count - 1
+            fila = indoorRetirados.Rows(i)
+            If fila.RowState <> DataRowState.Deleted Then
+                sql = sql & "SET @EQUIPO = (SELECT ISNULL(MAX(CODEQUIPO), 0) FROM EQUIPOSSTOCK WHERE ESN = @XESN" & i & " AND CODPRODUCTO = @XPRODUCTO" & i & ") " & vbCrLf & _
+                            "IF @EQUIPO = 0 " & vbCrLf & _
+                            "	BEGIN " & vbCrLf & _
+                            "		SET @EQUIPO = (SELECT ISNULL(MAX(CODEQUIPO), 0) + 1 FROM EQUIPOSSTOCK) " & vbCrLf & _
+                            "		INSERT INTO EQUIPOSSTOCK(CODEQUIPO, ESN, CODSUCURSAL, CODPRODUCTO, ESTADO) VALUES(@EQUIPO, @XESN" & i & ", " & codTecnicoDeposito & ", @XPRODUCTO" & i & ", 0) " & vbCrLf & _
+                            "	END " & vbCrLf & _
+                            "ELSE " & vbCrLf & _
+                            "	UPDATE EQUIPOSSTOCK SET ESTADO = 0, CODSUCURSAL = " & codTecnicoDeposito & " WHERE CODEQUIPO = @EQUIPO " & vbCrLf & _
+                            "INSERT INTO RETIROMATERIALESSUBDETALLE(CODSERVICIO, CODPRODUCTO, CODEQUIPO, CODEMPRESA) VALUES(" & codigo & ", @XPRODUCTO" & i & ", @EQUIPO, " & codEmpresa & ")" & vbCrLf
+                cmd.Parameters.AddWithValue("@XPRODUCTO" & i, CLng(Val(fila("CODPRODUCTO") & "")))
+                cmd.Parameters.AddWithValue("@XESN" & i, Trim(fila("NUMSERIEINDOOR") & ""))
+            End If
+        Next
+        cmd.CommandText = sql
+        cmd.ExecuteNonQuery()
+        cmd.Parameters.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Gives back the serials of service codigo (installed ones to ESTADO 0, withdrawn ones to
+    ''' ESTADO 1) and deletes all its lines, on cmd.
+    ''' </summary>
+    Private Sub BorrarDetalle(ByVal codigo As Long)
+        sql = ""
+        sql = "UPDATE EQUIPOSSTOCK SET ESTADO = 0 WHERE CODEQUIPO IN (SELECT CODEQUIPO FROM SERVICIOANTELLSUBDETALLE WHERE CODSERVICIO = " & codigo & ") " & vbCrLf & _
+              "UPDATE EQUIPOSSTOCK SET ESTADO = 1 WHERE CODEQUIPO IN (SELECT CODEQUIPO FROM RETIROMATERIALESSUBDETALLE WHERE CODSERVICIO = " & codigo & ") " & vbCrLf & _
+              "DELETE FROM SERVICIOANTELLSUBDETALLE WHERE CODSERVICIO = " & codigo & " " & vbCrLf & _
+              "DELETE FROM RETIROMATERIALESSUBDETALLE WHERE CODSERVICIO = " & codigo & " " & vbCrLf & _
+              "DELETE FROM DETALLESERVICIO WHERE CODSERVICIO = " & codigo & " " & vbCrLf & _
+              "DELETE FROM RETIROMATERIALES WHERE CODSERVICIO = " & codigo & " " & vbCrLf & _
+              "DELETE FROM MATERIALADICIONAL WHERE CODSERVICIO = " & codigo & " "
+        cmd.CommandText = sql
+        cmd.ExecuteNonQuery()
+    End Sub
+
+    ''' <summary>
+    ''' Reads a whole worksheet of an Excel book through the ACE OLE DB provider. HDR=YES makes the
+    ''' first sheet row the column names; PlanillaServicios reads the next row as the category of
+    ''' each column (CABECERA, DECO, SMART, MATERIALES, TIPOS_SERVICIO) and the data after it.
+    ''' Rango is not used: the whole sheet is read.
+    ''' </summary>
+    Public Function Importar(ByVal Libro As String, ByVal Hoja As String, ByVal Rango As String) As DataTable
+
+        Dim strCn As String = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Libro & ";Extended Properties=""Excel 12.0 Xml;HDR=YES;"""
+        Dim sCn As New OleDb.OleDbConnection(strCn)
+
+        Try
+            If Not IO.File.Exists(Libro) Then
+                MsgBox("No se encontró el Libro: " & Libro, MsgBoxStyle.Critical, "Ruta no válida")
+                Exit Function
+            End If
+        Catch ex As Exception
+
+        End Try
+
+        Dim daHoja As New OleDb.OleDbDataAdapter("Select *  From [" & Hoja & "$]", sCn)
+        Dim dtHoja As DataTable = New DataTable
+
+        Try
+            daHoja.Fill(dtHoja)
+        Catch ex As Exception
+            MsgBox("Error.... Verifique el Ubicación del Archivo y el Nombre de la Hoja... " & vbCrLf & "De lo Contrario comuniquese con el Administrador del Sistema..", MsgBoxStyle.Critical, "Ingreso de Servicios por Planilla")
+        End Try
+        Return dtHoja
+
+    End Function
+
+    ''' <summary>
+    ''' Saves every service of an imported sheet in one transaction, each as Insertar saves one:
+    ''' the header (number = the sheet's OT, voucher type OT, the technician's depot as branch), its
+    ''' equipment lines at the product's last cost, and its serials marked ESTADO 1. The rows of
+    ''' dtDetalle and dtIndoor belong to the header row with the same CodServicio, a provisional
+    ''' code of the dialog; the saved code is MAX + 1 in the batch. Returns the text to show.
+    ''' </summary>
+    Public Function InsertarPlanilla(ByVal dtCabecera As DataTable, ByVal dtDetallePlanilla As DataTable, ByVal dtIndoorPlanilla As DataTable, ByVal codMoneda As Object, ByVal codUsuario As Long, ByVal cotizacion1 As String, ByVal cotizacion2 As String, ByVal codEmpresa As Long, ByVal fecha As String) As String
+
+        Dim codComprobante As Long = Val(funcion.Descripcion_Tabla("CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", "OT", codEmpresa))
+        Dim cot1 As Decimal = If(IsNumeric(cotizacion1), CDec(cotizacion1), 0D)
+        Dim cot2 As Decimal = If(IsNumeric(cotizacion2), CDec(cotizacion2), 0D)
+        Dim cabecera, fila As DataRow
+        Dim cod As Long
+        Dim n, j As Integer
+
+        ser.Abrir(sqlc)
+        myTrans = sqlc.BeginTransaction(IsolationLevel.ReadCommitted, "InsertarPlanillaServicio")
+        cmd.Connection = sqlc
+        cmd.Transaction = myTrans
+
+        Try
+            For i = 0 To dtCabecera.Rows.Count - 1
+                cabecera = dtCabecera.Rows(i)
+                sql = ""
+                sql = "DECLARE @CODIGO AS NUMERIC(18) " & vbCrLf & _
+                      "SET @CODIGO = (SELECT ISNULL(MAX(CODSERVICIO), 0) + 1 FROM SERVICIOANTELL) " & vbCrLf & _
+                      "INSERT INTO SERVICIOANTELL(CODSERVICIO, CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, NUMSERVICIO, CODTECNICO, CODORDENTRABAJO, CODMONEDA, COTIZACION1, COTIZACION2, VIATICO, OBSERVACION, NOMBRECONFORMIDADCLIE, CERTIFICADOR, EMPRESAINSTALADORA, FECHASERVICIO, FECHACONFORMIDAD, NROCUENTA, CODUSUARIO, FECGRA) " & _
+                      "VALUES(@CODIGO, " & codEmpresa & ", @SUCURSAL, " & codComprobante & ", @NUMSERVICIO, @TECNICO, @ORDENTRABAJO, " & Val(codMoneda & "") & ", @COTIZACION1, @COTIZACION2, 0, '', @CONFORME, @CERTIFICADOR, @INSTALADORA, @FECHASERVICIO, @FECHACONFORMIDAD, @NROCUENTA, " & codUsuario & ", GETDATE()) " & vbCrLf & _
+                      "SELECT @CODIGO AS CODIGO"
+                cmd.Parameters.AddWithValue("@SUCURSAL", CLng(Val(cabecera("CodSucursal") & "")))
+                cmd.Parameters.AddWithValue("@NUMSERVICIO", cabecera("OT") & "")
+                cmd.Parameters.AddWithValue("@TECNICO", CLng(Val(cabecera("CodTecnico") & "")))
+                cmd.Parameters.AddWithValue("@ORDENTRABAJO", CLng(Val(cabecera("CodOT") & "")))
+                cmd.Parameters.AddWithValue("@COTIZACION1", cot1)
+                cmd.Parameters.AddWithValue("@COTIZACION2", cot2)
+                cmd.Parameters.AddWithValue("@CONFORME", cabecera("Conforme") & "")
+                cmd.Parameters.AddWithValue("@CERTIFICADOR", cabecera("Certificacion") & "")
+                cmd.Parameters.AddWithValue("@INSTALADORA", cabecera("EmpInstaladora") & "")
+                cmd.Parameters.AddWithValue("@FECHASERVICIO", CDate(cabecera("FechaServicio")))
+                cmd.Parameters.AddWithValue("@FECHACONFORMIDAD", CDate(cabecera("FechaConforme")))
+                cmd.Parameters.AddWithValue("@NROCUENTA", cabecera("Contrato") & "")
+                cmd.CommandText = sql
+                cod = CLng(cmd.ExecuteScalar())
+                cmd.Parameters.Clear()
+
+                sql = ""
+                n = 0
+                For j = 0 To dtDetallePlanilla.Rows.Count - 1
+                    fila = dtDetallePlanilla.Rows(j)
+                    If fila("CodServicio") & "" = cabecera("CodServicio") & "" Then
+                        n = n + 1
+                        sql = sql & "INSERT INTO DETALLESERVICIO(CODSERVICIO, LINEANUMERO, CODPRODUCTO, CANTIDAD, COSTO, CODEMPRESA) SELECT " & cod & ", " & n & ", CODPRODUCTO, @DCANTIDAD" & j & ", ISNULL(ULTIMOCOSTO, 0), " & codEmpresa & " FROM PRODUCTOS WHERE CODPRODUCTO = @DPRODUCTO" & j & vbCrLf
+                        cmd.Parameters.AddWithValue("@DPRODUCTO" & j, CLng(Val(fila("CodProducto") & "")))
+                        cmd.Parameters.AddWithValue("@DCANTIDAD" & j, CDec(fila("Cantidad")))
+                    End If
+                Next
+                For j = 0 To dtIndoorPlanilla.Rows.Count - 1
+                    fila = dtIndoorPlanilla.Rows(j)
+                    If fila("CodServicio") & "" = cabecera("CodServicio") & "" Then
+                        sql = sql & "INSERT INTO SERVICIOANTELLSUBDETALLE(CODSERVICIO, CODPRODUCTO, CODEQUIPO, CODEMPRESA) VALUES(" & cod & ", @IPRODUCTO" & j & ", @IEQUIPO" & j & ", " & codEmpresa & ")" & vbCrLf & _
+                                    "UPDATE EQUIPOSSTOCK SET ESTADO = 1 WHERE CODEQUIPO = @IEQUIPO" & j & vbCrLf
+                        cmd.Parameters.AddWithValue("@IPRODUCTO" & j, CLng(Val(fila("CodProducto") & "")))
+                        cmd.Parameters.AddWithValue("@IEQUIPO" & j, CLng(Val(fila("CodEquipo") & "")))
+                    End If
+                Next
+                If sql <> "" Then
+                    cmd.CommandText = sql
+                    cmd.ExecuteNonQuery()
+                    cmd.Parameters.Clear()
+                End If
+
+                auditoria.InsertarMovimiento("Servicio Torvelix", funcion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", cabecera("CodSucursal") & "", codEmpresa), "Planilla de Servicios Técnico = " & funcion.Descripcion_Tabla("DESTECNICO", "OTTECNICO", "CODTECNICO", cabecera("CodTecnico") & "", codEmpresa), cabecera("OT") & "", "", "", "", cabecera("FechaServicio") & "", fecha, "", "", CStr(n), 1, 0, 0, codUsuario, codEmpresa, cmd)
+            Next
+
+            myTrans.Commit()
+            Return "Fueron insertados " & dtCabecera.Rows.Count & " servicios"
+        Catch ex As Exception
+            Try
+                myTrans.Rollback("InsertarPlanillaServicio")
+            Catch e As Exception
+            End Try
+            Return "No se insertaron los servicios: " & ex.Message
+        Finally
+            cmd.Parameters.Clear()
+            ser.Cerrar(sqlc)
+        End Try
+    End Function
+
 End Class
