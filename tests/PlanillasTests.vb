@@ -1,0 +1,119 @@
+Imports System.Globalization
+Imports System.Threading
+Imports System.Windows.Forms
+
+''' <summary>
+''' The two sheet imports driven through the forms (company 4427, codes 442701, numbers PL..):
+''' the import dialog is answered as if the sheet had been read (Mono has no OleDb), then the
+''' form's own save and browse run. The forms take dates in the Spanish day-first setting.
+''' </summary>
+Public Class PlanillasTests
+    Implements IDisposable
+
+    Private Const EMPRESA As Long = 4427
+    Private culturaAnterior As CultureInfo
+
+    Public Sub New()
+        culturaAnterior = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
+        ' ServicioFennobex.Insertar writes C:\LOCO.TXT, a folder C: under the working folder here.
+        IO.Directory.CreateDirectory(IO.Path.Combine(Environment.CurrentDirectory, "C:"))
+        If Valor("SELECT COUNT(*) FROM SUCURSAL WHERE CODSUCURSAL = 442701") = 0 Then
+            Insertar("SUCURSAL", "CODSUCURSAL,NUMSUCURSAL,DESSUCURSAL,CODEMPRESA", 442701, "PL1", "Sucursal Planillas", EMPRESA)
+            Insertar("TIPOCOMPROBANTE", "CODCOMPROBANTE,NUMTIPOCOMPRO,DESCOMPROBANTE,CODEMPRESA", 442701, "PLC", "Orden Planillas", EMPRESA)
+            Insertar("TIPOSERVICIO", "CODTIPOSERV,NUMTIPOSERV,DESTIPOSERV,CODEMPRESA", 442701, "PLS", "Instalacion Planillas", EMPRESA)
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Thread.CurrentThread.CurrentCulture = culturaAnterior
+    End Sub
+
+    ''' <summary>
+    ''' J36: the rows of the sheet go from the import dialog into the form's detail (a trailing
+    ''' empty row is dropped, empty cells come as "" and 0), Grabar stores them as one sheet and the
+    ''' form shows it back from the database.
+    ''' </summary>
+    <Fact>
+    Public Sub ServiciosFennobex_GrabaLaPlanillaImportadaYLaMuestra()
+        Dim hoja As New DataTable
+        For Each columna As String In New String() {"NumServicio", "TipoSolicitud", "RESPONSABLE", "NroCuenta", "ESTADO", "Conformidad"}
+            hoja.Columns.Add(columna, GetType(String))
+        Next
+        hoja.Columns.Add("COSTOFIJO", GetType(Double))
+        hoja.Columns.Add("FechaGestion", GetType(Date))
+        hoja.Rows.Add("442711", "Instalacion", "Perez", "CTA-PL1", "Cerrado", "Conforme", 1500.5, New Date(2031, 3, 15))
+        hoja.Rows.Add("442712", "Reparacion", "Gomez", Nothing, "Cerrado", Nothing, Nothing, New Date(2031, 3, 16))
+        hoja.Rows.Add(Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
+
+        Using p As New Pantallas(EMPRESA)
+            p.Respuesta = Sub(f As Form)
+                              If TypeOf f Is Servicios.PlanillaServicioFennobex Then
+                                  Pantallas.Llamar(f, "CargarPlanilla", hoja)
+                                  f.DialogResult = DialogResult.OK
+                              End If
+                          End Sub
+            Dim form As New Servicios.ServiciosFENNOBEX
+            form.Show()
+            form.cmdNuevo.PerformClick()
+            Pantallas.Llamar(form, "LinkLabel1_LinkClicked", form.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
+            Assert.Equal(2, form.dtDetalle.Rows.Count)
+            form.Fecha3.Text = "01/03/2031"
+            form.Fecha2.Text = "31/03/2031"
+            form.cmdGrabar.PerformClick()
+
+            Assert.Empty(p.Mensajes)
+            Dim lineas As DataRow() = form.dtDetalle.Select("", "NUMSERVICIO")
+            Assert.Equal("442711|Instalacion|CTA-PL1|1500,50|Conforme|15/03/2031|01/03/2031|31/03/2031", Linea(lineas(0)))
+            Assert.Equal("442712|Reparacion|0|0,00||16/03/2031|01/03/2031|31/03/2031", Linea(lineas(1)))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' J31: Nuevo takes the orders of the sheet from the import dialog, the header codes are
+    ''' checked as typed, Grabar stores each order and the form then browses them.
+    ''' </summary>
+    <Fact>
+    Public Sub OrdenTrabajoExcel_GrabaLasOrdenesImportadasYLasRecorre()
+        Using p As New Pantallas(EMPRESA)
+            p.Respuesta = Sub(f As Form)
+                              If TypeOf f Is Servicios.PlanillaOrdenTrabajo Then
+                                  Dim planilla As DataTable = CType(f, Servicios.PlanillaOrdenTrabajo).dtFennobex
+                                  planilla.Rows.Add(1, "", "PL-OT-1", "15/03/2031", "Sin senal", "Instalacion Planillas", "021 555", "Asuncion", "Celda 4", "Calle 1", "CTA-9", "Ana Planillas", "Plan 10", "Hogar")
+                                  planilla.Rows.Add(2, "", "PL-OT-2", "16/03/2031", "Lento", "Instalacion Planillas", "021 556", "Luque", "Celda 5", "Calle 2", "CTA-8", "Luis Planillas", "Plan 20", "Empresa")
+                                  f.DialogResult = DialogResult.OK
+                              End If
+                          End Sub
+            Dim form As New Servicios.PlanillaOrdenTrabajoExcel
+            form.Show()
+            form.cmdNuevo.PerformClick()
+            Assert.Equal(2, CType(Pantallas.Miembro(form, "dtDetalle"), DataTable).Rows.Count)
+            form.TextBox1.Text = "PL1"
+            Pantallas.Llamar(form, "TextBox1_Validated", form, EventArgs.Empty)
+            form.TextBox2.Text = "PLC"
+            Pantallas.Llamar(form, "TextBox2_Validated", form, EventArgs.Empty)
+            form.cmdGrabar.PerformClick()
+
+            Dim vistas As New List(Of String)
+            vistas.Add(Orden(form))
+            form.cmdSiguiente.PerformClick()
+            vistas.Add(Orden(form))
+            Assert.Empty(p.Mensajes)
+            Assert.Equal("PL-OT-1|Sucursal Planillas|Orden Planillas|PLS|Ana Planillas|15/03/2031|PL-OT-1", vistas(0))
+            Assert.Equal("PL-OT-2|Sucursal Planillas|Orden Planillas|PLS|Luis Planillas|16/03/2031|PL-OT-2", vistas(1))
+        End Using
+    End Sub
+
+    Private Function Linea(ByVal fila As DataRow) As String
+        Return String.Join("|", fila("NUMSERVICIO"), fila("TipoSolicitud"), fila("NroCuenta"), CDec(fila("COSTOFIJO")).ToString("0.00"), fila("Conformidad"), fila("FechaGestion"), fila("FechaInicio"), fila("FechaCierre"))
+    End Function
+
+    ''' <summary>
+    ''' The order on screen: number, branch, voucher type, service type, client, claim date, and
+    ''' the order number of the grid's line.
+    ''' </summary>
+    Private Function Orden(ByVal form As Servicios.PlanillaOrdenTrabajoExcel) As String
+        Dim detalle As DataTable = Pantallas.Miembro(form, "dtDetalle")
+        Return String.Join("|", form.TextBox3.Text, form.Label13.Text, form.Label2.Text, form.TextBox16.Text, form.TextBox4.Text, form.Fecha1.Text, detalle.Rows(0)("NumOrdenTrabajo"))
+    End Function
+End Class
