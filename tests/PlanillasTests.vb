@@ -32,10 +32,11 @@ Public Class PlanillasTests
     ''' <summary>
     ''' J36: the rows of the sheet go from the import dialog into the form's detail (a trailing
     ''' empty row is dropped, empty cells come as "" and 0), Grabar stores them as one sheet and the
-    ''' form shows it back from the database.
+    ''' form shows it back from the database; Buscar finds a service of it by its number, and
+    ''' Eliminar, confirmed, deletes the whole sheet.
     ''' </summary>
     <Fact>
-    Public Sub ServiciosFennobex_GrabaLaPlanillaImportadaYLaMuestra()
+    Public Sub ServiciosFennobex_GrabaBuscaYEliminaLaPlanillaImportada()
         Dim hoja As New DataTable
         For Each columna As String In New String() {"NumServicio", "TipoSolicitud", "RESPONSABLE", "NroCuenta", "ESTADO", "Conformidad"}
             hoja.Columns.Add(columna, GetType(String))
@@ -66,15 +67,27 @@ Public Class PlanillasTests
             Dim lineas As DataRow() = form.dtDetalle.Select("", "NUMSERVICIO")
             Assert.Equal("442711|Instalacion|CTA-PL1|1500,50|Conforme|15/03/2031|01/03/2031|31/03/2031", Linea(lineas(0)))
             Assert.Equal("442712|Reparacion|0|0,00||16/03/2031|01/03/2031|31/03/2031", Linea(lineas(1)))
+
+            p.Respuesta = Sub(f As Form) Elegir(f, "442712")
+            form.cmdBuscar.PerformClick()
+            Assert.Equal("442712|Reparacion|2", String.Join("|", form.TextBox2.Text, form.TextBox7.Text, form.dtDetalle.Rows.Count))
+            p.Respuesta = Sub(f As Form) f.DialogResult = DialogResult.Yes
+            ' A click takes the focus to the button first (Mono's grid fails on leaving when unbound).
+            form.cmdEliminar.Select()
+            form.cmdEliminar.PerformClick()
+            Assert.Empty(p.Mensajes)
+            Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM SERVICIOFENNOBEX WHERE CODEMPRESA = " & EMPRESA)))
         End Using
     End Sub
 
     ''' <summary>
     ''' J31: Nuevo takes the orders of the sheet from the import dialog, the header codes are
-    ''' checked as typed, Grabar stores each order and the form then browses them.
+    ''' checked as typed, Grabar stores each order and the form then browses them; Buscar finds one
+    ''' by its number, Modificar changes its state and observation, and Eliminar, confirmed,
+    ''' deletes it and shows the other.
     ''' </summary>
     <Fact>
-    Public Sub OrdenTrabajoExcel_GrabaLasOrdenesImportadasYLasRecorre()
+    Public Sub OrdenTrabajoExcel_GrabaRecorreBuscaModificaYEliminaLasOrdenes()
         Using p As New Pantallas(EMPRESA)
             p.Respuesta = Sub(f As Form)
                               If TypeOf f Is Servicios.PlanillaOrdenTrabajo Then
@@ -101,7 +114,37 @@ Public Class PlanillasTests
             Assert.Empty(p.Mensajes)
             Assert.Equal("PL-OT-1|Sucursal Planillas|Orden Planillas|PLS|Ana Planillas|15/03/2031|PL-OT-1", vistas(0))
             Assert.Equal("PL-OT-2|Sucursal Planillas|Orden Planillas|PLS|Luis Planillas|16/03/2031|PL-OT-2", vistas(1))
+
+            p.Respuesta = Sub(f As Form) Elegir(f, "PL-OT-1")
+            form.cmdBuscar.PerformClick()
+            Assert.Equal("PL-OT-1|Sucursal Planillas|Orden Planillas|PLS|Ana Planillas|15/03/2031|PL-OT-1", Orden(form))
+            ' The user's rights enable these two (MDIBanda gives them before showing the form).
+            form.cmdModificar.Enabled = True
+            form.cmdEliminar.Enabled = True
+            form.cmdModificar.PerformClick()
+            form.TextBox20.Text = "1"
+            form.TextBox5.Text = "REVISADO"
+            form.cmdGrabar.PerformClick()
+            Assert.Equal("PL-OT-1|1|REVISADO|REVISADO", String.Join("|", form.TextBox3.Text, form.TextBox20.Text, form.TextBox5.Text, Valor("SELECT OBSERVACION FROM ORDENTRABAJO WHERE NUMORDENTRABAJO = 'PL-OT-1'")))
+            p.Respuesta = Sub(f As Form) f.DialogResult = DialogResult.Yes
+            form.cmdEliminar.PerformClick()
+            Assert.Empty(p.Mensajes)
+            Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM ORDENTRABAJO WHERE NUMORDENTRABAJO = 'PL-OT-1'")))
+            Assert.Equal("PL-OT-2", form.TextBox3.Text)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Answers the lookup dialog as a user does: picks the row with the given number, Aceptar.
+    ''' </summary>
+    Private Sub Elegir(ByVal f As Form, ByVal numero As String)
+        If Not TypeOf f Is Servicios.BuscadoresGrilla Then Exit Sub
+        Dim buscador As Servicios.BuscadoresGrilla = f
+        Dim filas As DataTable = buscador.DataGrid1.DataSource
+        For i As Integer = 0 To filas.Rows.Count - 1
+            If filas.Rows(i)("NUMERO").ToString = numero Then buscador.DataGrid1.CurrentRowIndex = i
+        Next
+        buscador.cmdAceptar.PerformClick()
     End Sub
 
     Private Function Linea(ByVal fila As DataRow) As String

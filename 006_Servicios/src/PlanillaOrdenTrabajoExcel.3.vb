@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Work orders of Fennobex: Nuevo imports a sheet through the PlanillaOrdenTrabajo dialog into
 ''' dtDetalle, Grabar stores its lines with the header codes typed above the grid, and the
-''' navigation and search buttons show the stored orders one by one (dtCodigo holds their keys).
+''' navigation and search buttons show the stored orders one by one (dtCodigo holds their keys);
+''' Modificar and Eliminar act on the order shown.
 ''' </summary>
 Partial Public Class PlanillaOrdenTrabajoExcel
     Private OTFennobex As New SentOTFennobex.Orden
@@ -60,8 +61,16 @@ Partial Public Class PlanillaOrdenTrabajoExcel
         Nuevo()
     End Sub
 
+    Private Sub cmdModificar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdModificar.Click
+        Modificar()
+    End Sub
+
     Private Sub cmdGrabar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGrabar.Click
         Grabar()
+    End Sub
+
+    Private Sub cmdEliminar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEliminar.Click
+        Eliminar()
     End Sub
 
     Private Sub cmdBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBuscar.Click
@@ -102,6 +111,7 @@ Partial Public Class PlanillaOrdenTrabajoExcel
 
         Limpiar()
         cmdGrabar.Enabled = True
+        cmdGrabar.Text = "&Grabar"
         frmPlanilla.ShowDialog()
 
         For Each fila As DataRow In frmPlanilla.dtFennobex.Rows
@@ -144,18 +154,67 @@ Partial Public Class PlanillaOrdenTrabajoExcel
             Exit Sub
         End If
 
-        If OTFennobex.Insertar(UsuCodigo, EmpCodigo, Val(TextBox1.Tag), Val(TextBox20.Text), dtDetalle, Val(TextBox2.Tag), Val(TextBox7.Tag), _
-                               Val(TextBox16.Tag), Val(TextBox10.Tag), Val(TextBox9.Tag), Val(TextBox8.Tag), Val(TextBox18.Tag), Fecha2.FechaDate) Then
-            Mensaje("Registro guardado correctamente", WinPopup1)
+        ' The caption carries the mode, as in the other forms: Modificar sets "&Grabar Mod.".
+        If cmdGrabar.Text = "&Grabar" Then
+            If OTFennobex.Insertar(UsuCodigo, EmpCodigo, Val(TextBox1.Tag), Val(TextBox20.Text), dtDetalle, Val(TextBox2.Tag), Val(TextBox7.Tag), _
+                                   Val(TextBox16.Tag), Val(TextBox10.Tag), Val(TextBox9.Tag), Val(TextBox8.Tag), Val(TextBox18.Tag), Fecha2.FechaDate) Then
+                Mensaje("Registro guardado correctamente", WinPopup1)
+            Else
+                Mensaje("El registro no se ha guardado", WinPopup1)
+                Exit Sub
+            End If
         Else
-            Mensaje("El registro no se ha guardado", WinPopup1)
-            Exit Sub
+            If OTFennobex.Modificar(Val(TextBox3.Tag), EmpCodigo, TextBox5.Text, TextBox20.Text, Fecha2.FechaCadena, dtDetalle) Then
+                Mensaje("Registro Modificado", WinPopup1)
+            Else
+                Mensaje("Registro No se Modifico", WinPopup1)
+                Exit Sub
+            End If
         End If
 
         cmdGrabar.Enabled = False
-        Limpiar()
-        CargarDatos = True
-        VerificarDatos()
+        If cmdGrabar.Text = "&Grabar Mod." Then
+            ' The order stays on screen, read again as stored.
+            cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar()
+        Else
+            Limpiar()
+            CargarDatos = True
+            VerificarDatos()
+        End If
+        cmdNuevo.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Orden.Modificar stores the state, the contact date and the observation of the order on
+    ''' screen, so those are the fields to change before Grabar. While a sheet is being entered
+    ''' (Grabar enabled) TextBox3.Tag holds a code of the sheet, not of a stored order, so neither
+    ''' Modificar nor Eliminar acts then.
+    ''' </summary>
+    Private Sub Modificar()
+        If Val(TextBox3.Tag) <> 0 And Not cmdGrabar.Enabled Then
+            cmdGrabar.Enabled = True
+            cmdGrabar.Text = "&Grabar Mod."
+            TextBox20.Focus()
+        End If
+    End Sub
+
+    Private Sub Eliminar()
+        If Val(TextBox3.Tag) <> 0 And Not cmdGrabar.Enabled Then
+            Dim frmM As New frmMensaje
+            frmM.lblMensaje.Text = "¿Está seguro de eliminar este registro?"
+            frmM.ShowDialog()
+            If frmM.DialogResult = Windows.Forms.DialogResult.Yes Then
+                If OTFennobex.Eliminar(Val(TextBox3.Tag), dtDetalle, UsuCodigo, EmpCodigo) Then
+                    Limpiar()
+                    CargarDatos = True
+                    VerificarDatos()
+                    Mensaje("Registro Eliminado", WinPopup1)
+                Else
+                    Mensaje("Registro no fue Eliminado", WinPopup1)
+                End If
+            End If
+        End If
         cmdNuevo.Focus()
     End Sub
 
