@@ -1,17 +1,11 @@
-Imports System.Globalization
-Imports System.Threading
-
 ''' <summary>
 ''' The data classes (001-005, 007, 008, 012) through the stand-in: each job of each class once, on
-''' rows of company 4419 (codes 441901.., numbers DT..). The classes read and write dates and
-''' amounts in the Spanish day-first regional setting the program runs under, so the tests run in
-''' it.
+''' rows of company 4419 (codes 441901.., numbers DT..).
 ''' </summary>
 Public Class DatosTests
-    Implements IClassFixture(Of DatosTests.Datos), IDisposable
+    Implements IClassFixture(Of DatosTests.Datos)
 
     Private Const EMPRESA As Long = 4419
-    Private culturaAnterior As CultureInfo
 
     ''' <summary>
     ''' Branch, voucher type, technician, client, currency, service type and this terminal's
@@ -33,12 +27,6 @@ Public Class DatosTests
     End Class
 
     Public Sub New(ByVal datos As Datos)
-        culturaAnterior = Thread.CurrentThread.CurrentCulture
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Thread.CurrentThread.CurrentCulture = culturaAnterior
     End Sub
 
     ''' <summary>
@@ -118,8 +106,6 @@ Public Class DatosTests
         detalle.Columns.Add("COSTOFIJO", GetType(Double))
         detalle.Rows.Add("", "441901", "Instalacion", "CTA-1", "Cerrado", "Perez", "Conforme", "15/03/2031", "01/03/2031", "31/03/2031", 1500.5)
         detalle.Rows.Add("", "441999", "Reparacion", " ", "Cerrado", "Perez", "Conforme", "16/03/2031 10:30:00", "01/03/2031", "31/03/2031", 80)
-        ' The insert writes its last batch to C:\LOCO.TXT, a folder C: under the working folder here.
-        IO.Directory.CreateDirectory(IO.Path.Combine(Environment.CurrentDirectory, "C:"))
 
         Dim sent As New SentServicioFennobex.ServicioFennobex
         Assert.True(sent.Insertar(detalle, 1, EMPRESA, New Date(2031, 3, 1), New Date(2031, 3, 31), 0, "441901"))
@@ -295,45 +281,3 @@ Public Class DatosTests
         Return String.Join(",", (From r As DataRow In dt.Rows Select CStr(r(columna))).ToArray())
     End Function
 End Class
-
-''' <summary>
-''' Rows a test needs, written with a parameterised INSERT through BD.ABD, and a value read back.
-''' </summary>
-Friend Module AyudaDatos
-
-    Friend Sub Insertar(ByVal tabla As String, ByVal columnas As String, ByVal ParamArray valores() As Object)
-        Dim sqlc As New SqlConnection
-        Dim ser As New BD.ABD
-        Dim cmd As New SqlCommand
-        Dim nombres As New List(Of String)
-        Dim i As Integer
-        For i = 0 To valores.Length - 1
-            nombres.Add("@P" & i)
-            cmd.Parameters.AddWithValue("@P" & i, If(valores(i), DBNull.Value))
-        Next
-        cmd.CommandText = "INSERT INTO " & tabla & " (" & columnas & ") VALUES (" & String.Join(", ", nombres) & ")"
-        ser.Abrir(sqlc)
-        Try
-            cmd.Connection = sqlc
-            cmd.ExecuteNonQuery()
-        Finally
-            ser.Cerrar(sqlc)
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' The first column of the first row of a query, or Nothing.
-    ''' </summary>
-    Friend Function Valor(ByVal sql As String) As Object
-        Dim sqlc As New SqlConnection
-        Dim ser As New BD.ABD
-        ser.Abrir(sqlc)
-        Try
-            Dim resultado As Object = New SqlCommand(sql, sqlc).ExecuteScalar()
-            If IsDBNull(resultado) Then Return Nothing
-            Return resultado
-        Finally
-            ser.Cerrar(sqlc)
-        End Try
-    End Function
-End Module

@@ -318,21 +318,4 @@ Public Class InformesTests
     Private Shared Function Lista(ByVal dt As DataTable, ByVal columna As String) As String
         Return String.Join(",", (From r As DataRow In dt.Rows Select If(TypeOf r(columna) Is Decimal, CDec(r(columna)).ToString("0.##", Globalization.CultureInfo.InvariantCulture), r(columna).ToString())).ToArray())
     End Function
-
-    Private Shared Sub Insertar(ByVal tabla As String, ByVal columnas As String, ByVal ParamArray valores() As Object)
-        Dim sqlc As New SqlConnection
-        Dim ser As New BD.ABD
-        Dim cmd As New SqlCommand
-        For i As Integer = 0 To valores.Length - 1
-            cmd.Parameters.AddWithValue("@P" & i, If(valores(i), DBNull.Value))
-        Next
-        cmd.CommandText = "INSERT INTO " & tabla & " (" & columnas & ") VALUES (" & String.Join(", ", (From pr As SqlParameter In cmd.Parameters Select pr.ParameterName).ToArray()) & ")"
-        ser.Abrir(sqlc)
-        Try
-            cmd.Connection = sqlc
-            cmd.ExecuteNonQuery()
-        Finally
-            ser.Cerrar(sqlc)
-        End Try
-    End Sub
 End Class

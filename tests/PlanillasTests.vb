@@ -1,32 +1,20 @@
-Imports System.Globalization
-Imports System.Threading
 Imports System.Windows.Forms
 
 ''' <summary>
 ''' The two sheet imports driven through the forms (company 4427, codes 442701, numbers PL..):
 ''' the import dialog is answered as if the sheet had been read (Mono has no OleDb), then the
-''' form's own save and browse run. The forms take dates in the Spanish day-first setting.
+''' form's own save and browse run.
 ''' </summary>
 Public Class PlanillasTests
-    Implements IDisposable
 
     Private Const EMPRESA As Long = 4427
-    Private culturaAnterior As CultureInfo
 
     Public Sub New()
-        culturaAnterior = Thread.CurrentThread.CurrentCulture
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
-        ' ServicioFennobex.Insertar writes C:\LOCO.TXT, a folder C: under the working folder here.
-        IO.Directory.CreateDirectory(IO.Path.Combine(Environment.CurrentDirectory, "C:"))
         If Valor("SELECT COUNT(*) FROM SUCURSAL WHERE CODSUCURSAL = 442701") = 0 Then
             Insertar("SUCURSAL", "CODSUCURSAL,NUMSUCURSAL,DESSUCURSAL,CODEMPRESA", 442701, "PL1", "Sucursal Planillas", EMPRESA)
             Insertar("TIPOCOMPROBANTE", "CODCOMPROBANTE,NUMTIPOCOMPRO,DESCOMPROBANTE,CODEMPRESA", 442701, "PLC", "Orden Planillas", EMPRESA)
             Insertar("TIPOSERVICIO", "CODTIPOSERV,NUMTIPOSERV,DESTIPOSERV,CODEMPRESA", 442701, "PLS", "Instalacion Planillas", EMPRESA)
         End If
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Thread.CurrentThread.CurrentCulture = culturaAnterior
     End Sub
 
     ''' <summary>

@@ -222,24 +222,4 @@ Public Class ReportesTests
         Next
         Return String.Join(",", valores)
     End Function
-
-    Private Shared Sub Insertar(ByVal tabla As String, ByVal columnas As String, ByVal ParamArray valores() As Object)
-        Dim sqlc As New SqlConnection
-        Dim ser As New BD.ABD
-        Dim cmd As New SqlCommand
-        Dim i As Integer
-        Dim nombres As New List(Of String)
-        For i = 0 To valores.Length - 1
-            nombres.Add("@P" & i)
-            cmd.Parameters.AddWithValue("@P" & i, If(valores(i), DBNull.Value))
-        Next
-        cmd.CommandText = "INSERT INTO " & tabla & " (" & columnas & ") VALUES (" & String.Join(", ", nombres) & ")"
-        ser.Abrir(sqlc)
-        Try
-            cmd.Connection = sqlc
-            cmd.ExecuteNonQuery()
-        Finally
-            ser.Cerrar(sqlc)
-        End Try
-    End Sub
 End Class

@@ -1,18 +1,14 @@
-Imports System.Globalization
-Imports System.Threading
-
 ''' <summary>
 ''' Saving, changing and deleting Torvelix services (SentServicioTorvelix.Servicio, J34) and storing
 ''' an imported sheet of them (J37), read back by the class's own readers. Company 4405, codes
-''' 440501.., service numbers 4405... The tables have the columns the form and the dialog build;
-''' amounts are the text the form shows, in the Spanish regional setting the program runs under.
+''' 440501.., service numbers 4405... The tables have the columns the form and the dialog build; amounts are the
+''' text the form shows.
 ''' </summary>
 Public Class ServicioTests
-    Implements IClassFixture(Of ServicioTests.Datos), IDisposable
+    Implements IClassFixture(Of ServicioTests.Datos)
 
     Private Const EMPRESA As Long = 4405
     Private Const DEPOSITO As Long = 440501
-    Private culturaAnterior As CultureInfo
 
     ''' <summary>
     ''' Branch (the technician's depot), voucher types, technician, currency, products (440502 is
@@ -37,12 +33,6 @@ Public Class ServicioTests
     End Class
 
     Public Sub New(ByVal datos As Datos)
-        culturaAnterior = Thread.CurrentThread.CurrentCulture
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Thread.CurrentThread.CurrentCulture = culturaAnterior
     End Sub
 
     ''' <summary>
