@@ -48,13 +48,13 @@ Public Class FuncionTests
     ''' <summary>
     ''' The slots take the callers' SQL as given: an expression column, a break-out to a second
     ''' column with a joined table cut off by "---", and a key slot of predicates cut off the same
-    ''' way (ServicioTorvelix.8:118, 123). No row gives "".
+    ''' way (ServicioTorvelix.8:118, 123). No row gives Nothing.
     ''' </summary>
     <Fact>
     Public Sub Descripcion_Tabla_AceptaLosFragmentosDeLosFormularios()
         Assert.Equal("Deposito Prueba", funcion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", 441701L, EMPRESA))
         Assert.Equal("DT1  Deposito Prueba", funcion.Descripcion_Tabla("(RTRIM(NUMSUCURSAL)+'  ' + RTRIM(DESSUCURSAL))", "SUCURSAL", "CODSUCURSAL", "441701", EMPRESA))
-        Assert.Equal("", funcion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", 449999L, EMPRESA))
+        Assert.Null(funcion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", 449999L, EMPRESA))
         Dim descuento As Decimal = funcion.Descripcion_Tabla("'') AS NADA,ISNULL(D.PORCENTAJEDESCUENTO,0", "DESCUENTOPRODUCTO D, DESCUENTOCLIENTEPRODUCTO DC WHERE DC.CODDESCUENTO = D.CODDESCUENTO AND DC.CODPRODUCTO = " & 441701 & " AND DC.CODEMPRESA = " & EMPRESA & "--- ", "", "", EMPRESA)
         Assert.Equal(15D, descuento)
         Dim existencia As String = funcion.Descripcion_Tabla("'') AS NADA,ISNULL(CANTIDAD,0", "PRODUCTOSUCURSAL", "CODPRODUCTO = " & 441701 & " " & "AND CODSUCURSAL = " & 441701 & " ---", "", EMPRESA)

@@ -161,6 +161,8 @@ Partial Public Class ServicioTorvelix
             For i = 0 To detIndoor.Rows.Count - 1
                 detIndoor.Rows(i).Item("LIN") = i + 1
             Next
+            ' Bound anew, because Mono's DataGrid keeps the rows it counted before the table was refilled.
+            dgIndoor.DataSource = Nothing
             dgIndoor.DataSource = detIndoor
             MakeStyleIndoor()
         Else
@@ -175,6 +177,8 @@ Partial Public Class ServicioTorvelix
             For i = 0 To detIndoorRetirados.Rows.Count - 1
                 detIndoorRetirados.Rows(i).Item("LIN") = i + 1
             Next
+            ' Bound anew, because Mono's DataGrid keeps the rows it counted before the table was refilled.
+            DgIndoorRetirado.DataSource = Nothing
             DgIndoorRetirado.DataSource = detIndoorRetirados
             MakeStyleIndoorRetirados()
         Else

@@ -35,9 +35,9 @@ Partial Public Class ServicioTorvelix
         ' Tag, not the text.
         TextBox2.Tag = funcion.Descripcion_Tabla("CODCOMPROBANTE", "TIPOCOMPROBANTE", "NUMTIPOCOMPRO", TextBox2.Text, EmpCodigo)
         Label25.Text = funcion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", TextBox2.Tag, EmpCodigo)
-        MonedaPredeterminada()
         Fecha1.Text() = Now.ToShortDateString
         Fecha2.Text() = Now.ToShortDateString
+        MonedaPredeterminada()
         MostrarPanel = True
         TextBox1.Focus()
         TextBox1.ReadOnly = False

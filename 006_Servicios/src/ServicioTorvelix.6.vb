@@ -47,8 +47,8 @@ Partial Public Class ServicioTorvelix
         Fecha1.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "FECSERVICIO"))
 
         Fecha2.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "FECHACONFORMIDAD"))
-        DateTimePicker1.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "HORASERVICIO"))
-        DateTimePicker2.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "HORACONFORMIDAD"))
+        DateTimePicker1.DataBindings.Add(New System.Windows.Forms.Binding("Value", dtDescripcion, "HORASERVICIO"))
+        DateTimePicker2.DataBindings.Add(New System.Windows.Forms.Binding("Value", dtDescripcion, "HORACONFORMIDAD"))
 
         TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Tag", dtDescripcion, "CODTECNICO"))
         TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "NUMTECNICO"))
@@ -126,8 +126,8 @@ Partial Public Class ServicioTorvelix
         Fecha1.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "FECSERVICIO"))
 
         Fecha2.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "FECHACONFORMIDAD"))
-        DateTimePicker1.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "HORASERVICIO"))
-        DateTimePicker2.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "HORACONFORMIDAD"))
+        DateTimePicker1.DataBindings.Add(New System.Windows.Forms.Binding("Value", dtDescripcion, "HORASERVICIO"))
+        DateTimePicker2.DataBindings.Add(New System.Windows.Forms.Binding("Value", dtDescripcion, "HORACONFORMIDAD"))
 
         TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Tag", dtDescripcion, "CODTECNICO"))
         TextBox7.DataBindings.Add(New System.Windows.Forms.Binding("Text", dtDescripcion, "NUMTECNICO"))

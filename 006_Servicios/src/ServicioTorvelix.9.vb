@@ -130,6 +130,8 @@ Partial Public Class ServicioTorvelix
             dt.Dispose()
             MakeStyleMaterial()
             If dtMaterial.Rows.Count <> 0 Then
+                ' Bound anew, because Mono's DataGrid keeps the rows it counted before the table was refilled.
+                DgMaterial.DataSource = Nothing
                 DgMaterial.DataSource = dtMaterial
                 Dim pos As Integer = dtMaterial.Rows.Count - 1
                 Dim cGrid2 As New DataGridCell(pos, 0)
@@ -212,6 +214,8 @@ Partial Public Class ServicioTorvelix
             dt.Dispose()
             MakeStyleDetalleRetirados()
             If dtEquiposRetirados.Rows.Count <> 0 Then
+                ' Bound anew, because Mono's DataGrid keeps the rows it counted before the table was refilled.
+                DGEquiposRetirados.DataSource = Nothing
                 DGEquiposRetirados.DataSource = dtEquiposRetirados
                 Dim pos As Integer = dtEquiposRetirados.Rows.Count - 1
                 Dim cGrid2 As New DataGridCell(pos, 0)

@@ -40,13 +40,14 @@ Public Class Funcion
     End Function
 
     ''' <summary>
-    ''' The description column for a code, or "" when there is none. The column goes inside
+    ''' The description column for a code, or Nothing when there is none, which the forms read
+    ''' as "" and, put in a number, as 0. The column goes inside
     ''' RTRIM( ) AS DESCRIPCION, which a caller may close itself to put a column of its own under
     ''' that name ("'') AS NADA,ISNULL(D.PORCENTAJEDESCUENTO,0").
     ''' </summary>
     Public Function Descripcion_Tabla(ByVal campoDescripcion As String, ByVal tabla As String, ByVal campoCodigo As String, ByVal valorCodigo As Object, ByVal codEmpresa As Long) As String
         Dim dt As DataTable = Consultar("SELECT RTRIM(" & campoDescripcion & ") AS DESCRIPCION FROM " & tabla & " WHERE " & campoCodigo & " = @VALOR AND CODEMPRESA = " & codEmpresa, Texto(valorCodigo))
-        If dt.Rows.Count = 0 Then Return ""
+        If dt.Rows.Count = 0 Then Return Nothing
         Return Texto(dt.Rows(0).Item("DESCRIPCION"))
     End Function
 

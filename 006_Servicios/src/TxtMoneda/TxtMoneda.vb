@@ -44,9 +44,14 @@ Namespace Global.TxtMoneda
 
         ''' <summary>
         ''' Shows valor (a number, or its text) with TxtMonedaDecimales decimals; anything that is
-        ''' no number (Nothing, DBNull, "") leaves the box empty.
+        ''' no number (Nothing, DBNull, "") leaves the box empty. A text as SQL writes a number
+        ''' (RTRIM of a NUMERIC column: "25000.00") is read with its point for decimals; a point
+        ''' followed by three digits ("7.300") is the user's thousands separator.
         ''' </summary>
         Public Sub TextoSQL(ByVal valor As Object)
+            If TypeOf valor Is String AndAlso System.Text.RegularExpressions.Regex.IsMatch(CStr(valor).Trim, "^-?\d+\.(\d{1,2}|\d{4,})$") Then
+                valor = Decimal.Parse(CStr(valor).Trim, CultureInfo.InvariantCulture)
+            End If
             If valor Is Nothing OrElse IsDBNull(valor) OrElse Not IsNumeric(valor) Then
                 Text = ""
             Else
