@@ -365,12 +365,3 @@ Public Class CierreOrdenTrabajo
         Me.Text = "Cerrar Orden de Trabajo"
     End Sub
 End Class
-
-Public Class OrdenTrabajo
-    Inherits System.Windows.Forms.Form
-
-    Public Sub New()
-        Me.Name = "OrdenTrabajo"
-        Me.Text = "Orden de Trabajo"
-    End Sub
-End Class
