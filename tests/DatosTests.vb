@@ -26,9 +26,6 @@ Public Class DatosTests
         End Sub
     End Class
 
-    Public Sub New(ByVal datos As Datos)
-    End Sub
-
     ''' <summary>
     ''' Insert, modify and delete of a catalogue, each audited in AUDITORIATABLA inside its own
     ''' transaction.

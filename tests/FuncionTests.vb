@@ -42,9 +42,6 @@ Public Class FuncionTests
         End Sub
     End Class
 
-    Public Sub New(ByVal datos As Datos)
-    End Sub
-
     ''' <summary>
     ''' The slots take the callers' SQL as given: an expression column, a break-out to a second
     ''' column with a joined table cut off by "---", and a key slot of predicates cut off the same

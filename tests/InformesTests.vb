@@ -44,9 +44,6 @@ Public Class InformesTests
         End Sub
     End Class
 
-    Public Sub New(ByVal datos As Datos)
-    End Sub
-
     ''' <summary>J49: the pending orders of both branches by claim date, with their detail lines.</summary>
     <Fact>
     Public Sub RangoOrdenTrabajoFecha_PendientesPorFechaDeReclamo()

@@ -55,9 +55,6 @@ Public Class ReportesTests
         End Sub
     End Class
 
-    Public Sub New(ByVal datos As Datos)
-    End Sub
-
     <Fact>
     Public Sub CostoFennobexVsTorvelix_SigueElCruceElegido()
         Dim condicion As String = "AND S.NUMSUCURSAL >= 'RP1' AND S.NUMSUCURSAL <= 'RP2' AND SA.NUMSERVICIO >= '873001' AND SA.NUMSERVICIO <= '873003' " & MARZO_SA

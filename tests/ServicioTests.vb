@@ -32,9 +32,6 @@ Public Class ServicioTests
         End Sub
     End Class
 
-    Public Sub New(ByVal datos As Datos)
-    End Sub
-
     ''' <summary>
     ''' J34 save: header, two equipment lines, the decoder's serial, extra material and a withdrawn
     ''' decoder whose serial the depot never had. Each reader gives back what the form passed; the

@@ -38,9 +38,6 @@ Public Class ServicioTorvelixTests
         End Sub
     End Class
 
-    Public Sub New(ByVal datos As Datos)
-    End Sub
-
     ''' <summary>
     ''' J34 as a user runs it: Nuevo (today's rate comes with the default currency), the header,
     ''' the voucher type's default material (the cable), a decoder with its serial, extra material
