@@ -48,9 +48,10 @@ Public Module Principal
     Dim CambiarEmpresa As Boolean
 
     Public Sub Main()
-        ' "Cambiar de Empresa" calls Main from the window it has just closed. The loop below then
-        ' opens the window again for the company chosen.
-        If Application.MessageLoop Then
+        ' "Cambiar de Empresa" calls Main from the window it has just closed, so the session still
+        ' has its window (MDI). The loop below then opens the window again for the company chosen.
+        ' Application.MessageLoop can't tell it: Mono clears it when a message box closes.
+        If MDI IsNot Nothing Then
             CambiarEmpresa = True
             Exit Sub
         End If
@@ -89,6 +90,7 @@ Public Module Principal
             MDI = New MDIBanda
             Application.Run(MDI)
         Loop While CambiarEmpresa
+        MDI = Nothing
     End Sub
 
     ''' <summary>
