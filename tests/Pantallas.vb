@@ -61,6 +61,20 @@ Public Class Pantallas
         Return form.GetType.GetField(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(form)
     End Function
 
+    ''' <summary>A click of the left button in the middle of a control, as the mouse sends it.</summary>
+    Public Shared Sub Clic(ByVal control As Control)
+        Dim punto As New IntPtr((control.Height \ 2) << 16 Or (control.Width \ 2))
+        Llamar(control, "WndProc", Message.Create(control.Handle, &H201, New IntPtr(1), punto))
+        Llamar(control, "WndProc", Message.Create(control.Handle, &H202, IntPtr.Zero, punto))
+    End Sub
+
+    ''' <summary>Types a text into a box, a character message each, as the keyboard sends it.</summary>
+    Public Shared Sub Teclear(ByVal caja As Control, ByVal texto As String)
+        For Each letra As Char In texto
+            Llamar(caja, "WndProc", Message.Create(caja.Handle, &H102, New IntPtr(AscW(letra)), IntPtr.Zero))
+        Next
+    End Sub
+
     ''' <summary>Runs a private method of a form.</summary>
     Public Shared Function Llamar(ByVal form As Object, ByVal nombre As String, ByVal ParamArray argumentos() As Object) As Object
         Return form.GetType.GetMethod(nombre, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(form, argumentos)

@@ -123,6 +123,53 @@ Public Class PlanillasTests
     End Sub
 
     ''' <summary>
+    ''' J36 opens on the stored sheet (company 4428); after Nuevo a click in the emptied grid, and
+    ''' one back in a field, leave the form working.
+    ''' </summary>
+    <Fact>
+    Public Sub ServiciosFennobex_ClicEnLaGrillaVaciadaPorNuevo()
+        Insertar("SERVICIOFENNOBEX", "CODSERVICIOFENNOBEX,CODPLANILLAFENNOBEX,NUMSERVICIO,TIPOSOLICITUD,FECHAINICIO,FECHACIERRE,CODEMPRESA", 442801, 442801, 442811, "Instalacion", New Date(2031, 4, 1), New Date(2031, 4, 30), 4428)
+        Insertar("SERVICIOFENNOBEX", "CODSERVICIOFENNOBEX,CODPLANILLAFENNOBEX,NUMSERVICIO,TIPOSOLICITUD,FECHAINICIO,FECHACIERRE,CODEMPRESA", 442802, 442801, 442812, "Reparacion", New Date(2031, 4, 1), New Date(2031, 4, 30), 4428)
+        Using p As New Pantallas(4428)
+            Dim form As New Servicios.ServiciosFENNOBEX
+            form.Show()
+            Assert.Equal(2, form.dtDetalle.Rows.Count)
+            form.cmdNuevo.Select()
+            form.cmdNuevo.PerformClick()
+            Pantallas.Clic(form.dgDetalle)
+            form.Fecha3.Focus()
+            Assert.Equal(0, form.dtDetalle.Rows.Count)
+            Assert.Empty(p.Mensajes)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' J31: after orders were imported, Nuevo with the import dialog cancelled empties the grid; a
+    ''' click in it, and one back in a field, leave the form working.
+    ''' </summary>
+    <Fact>
+    Public Sub OrdenTrabajoExcel_ClicEnLaGrillaVaciadaPorNuevoCancelado()
+        Using p As New Pantallas(EMPRESA)
+            Dim importar As Boolean = True
+            p.Respuesta = Sub(f As Form)
+                              If importar AndAlso TypeOf f Is Servicios.PlanillaOrdenTrabajo Then
+                                  CType(f, Servicios.PlanillaOrdenTrabajo).dtFennobex.Rows.Add(1, "", "PL-OT-9", "15/03/2031", "Sin senal", "Instalacion Planillas", "021 555", "Asuncion", "Celda 4", "Calle 1", "CTA-9", "Ana Planillas", "Plan 10", "Hogar")
+                                  f.DialogResult = DialogResult.OK
+                              End If
+                          End Sub
+            Dim form As New Servicios.PlanillaOrdenTrabajoExcel
+            form.Show()
+            form.cmdNuevo.PerformClick()
+            importar = False
+            form.cmdNuevo.PerformClick()
+            Pantallas.Clic(form.dgdetalle)
+            form.TextBox1.Focus()
+            Assert.Equal(0, CType(Pantallas.Miembro(form, "dtDetalle"), DataTable).Rows.Count)
+            Assert.Equal(1, p.Mensajes.Count)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Answers the lookup dialog as a user does: picks the row with the given number, Aceptar.
     ''' </summary>
     Private Sub Elegir(ByVal f As Form, ByVal numero As String)

@@ -127,6 +127,33 @@ Public Class ServicioTorvelixTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Letters typed into the equipment quantity (an amount box) are refused, so leaving it checks
+    ''' the quantity that stays; and after Nuevo a click in each emptied grid (detail,
+    ''' material, withdrawn equipment) leaves the form working.
+    ''' </summary>
+    <Fact>
+    Public Sub CantidadConLetrasYClicEnLasGrillasVacias_NoTerminanElPrograma()
+        Using p As New Pantallas(EMPRESA)
+            Dim form As New Servicios.ServicioTorvelix
+            form.Show()
+            form.cmdNuevo.PerformClick()
+            Campo(form, form.TextBox1, "SV9")
+            Campo(form, form.TextBox11, "GRAMPA9")
+            Pantallas.Teclear(form.TxtMoneda3, "abc")
+            Assert.Equal("1", form.TxtMoneda3.Text)
+            Pantallas.Llamar(form, "TxtMoneda3_Validated", form.TxtMoneda3, EventArgs.Empty)
+            Assert.Empty(p.Mensajes)
+
+            form.cmdNuevo.PerformClick()
+            For Each grilla As DataGrid In New DataGrid() {form.dgDetalle, form.DgMaterial, form.DGEquiposRetirados}
+                form.TextBox1.Focus()
+                Pantallas.Clic(grilla)
+            Next
+            Assert.Empty(p.Mensajes)
+        End Using
+    End Sub
+
     ''' <summary>Types a value into a field and leaves it, as Enter or a click does.</summary>
     Private Shared Sub Campo(ByVal form As Form, ByVal caja As TextBox, ByVal texto As String)
         caja.Text = texto

@@ -130,6 +130,8 @@ Partial Public Class PlanillaOrdenTrabajoExcel
         Else
             dgdetalle.TableStyles.Clear()
             dgdetalle.DataSource = Nothing
+            ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
+            dgdetalle.DataSource = New DataTable
         End If
         TextBox1.Focus()
     End Sub

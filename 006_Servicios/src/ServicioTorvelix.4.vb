@@ -378,14 +378,20 @@ Partial Public Class ServicioTorvelix
         dtDetalle.Rows.Clear()
         Me.dgDetalle.DataSource = Nothing
         Me.dgDetalle.TableStyles.Clear()
+        ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
+        Me.dgDetalle.DataSource = New DataTable
 
         dtMaterial.Rows.Clear()
         Me.DgMaterial.DataSource = Nothing
         Me.DgMaterial.TableStyles.Clear()
+        ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
+        Me.DgMaterial.DataSource = New DataTable
 
         dtEquiposRetirados.Rows.Clear()
         Me.DGEquiposRetirados.DataSource = Nothing
         Me.DGEquiposRetirados.TableStyles.Clear()
+        ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
+        Me.DGEquiposRetirados.DataSource = New DataTable
 
         Me.detIndoor.Rows.Clear()
         Me.dgIndoor.TableStyles.Clear()

@@ -239,6 +239,8 @@ Public Class ServiciosFENNOBEX
         dtDetalle.Rows.Clear()
         dgDetalle.DataSource = Nothing
         dgDetalle.TableStyles.Clear()
+        ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
+        dgDetalle.DataSource = New DataTable
         MakeTableServicioFennobex()
         Try
             ' Once the data source is cleared there may be no current row, so any exception from

@@ -43,6 +43,16 @@ Namespace Global.TxtMoneda
         End Property
 
         ''' <summary>
+        ''' Only what an amount is typed with is taken: digits, the decimal and thousands separators
+        ''' of the regional settings, a minus sign, and Backspace and Enter, which the forms use.
+        ''' </summary>
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            Dim formato As NumberFormatInfo = CultureInfo.CurrentCulture.NumberFormat
+            If Not Char.IsDigit(e.KeyChar) AndAlso InStr(formato.NumberDecimalSeparator & formato.NumberGroupSeparator & formato.NegativeSign & vbBack & vbCr, e.KeyChar) = 0 Then e.Handled = True
+            MyBase.OnKeyPress(e)
+        End Sub
+
+        ''' <summary>
         ''' Shows valor (a number, or its text) with TxtMonedaDecimales decimals; anything that is
         ''' no number (Nothing, DBNull, "") leaves the box empty. A text as SQL writes a number
         ''' (RTRIM of a NUMERIC column: "25000.00") is read with its point for decimals; a point
