@@ -166,6 +166,23 @@ Public Class InformesTests
         End Using
     End Sub
 
+    ''' <summary>J57: the Detalle box alone chooses the detail or the summary per sheet.</summary>
+    <Fact>
+    Public Sub InfPlanillaFennobex_DetalleSegunLaCasillaDetalle()
+        Using p As New Pantallas
+            Dim form As New Servicios.InfPlanillaFennobex
+            form.Show()
+            Criterios(form.TextBox5, "8801", form.TextBox6, "8801", form.Fecha1, DESDE, form.Fecha2, HASTA)
+            form.CheckBox1.Checked = False
+            Dim ds As DataSet = Mostrar(form.cmdMostrar)
+            Assert.Equal("8801|2", Lista(ds.Tables("Planillas"), "CODPLANILLAFENNOBEX") & "|" & Lista(ds.Tables("Planillas"), "CANTIDAD"))
+            form.CheckBox1.Checked = True
+            form.FlatCheckBox1.Checked = False
+            ds = Mostrar(form.cmdMostrar)
+            Assert.Equal("880001,880010", Lista(ds.Tables("Planillas"), "NUMSERVICIO"))
+        End Using
+    End Sub
+
     ''' <summary>J58: Fennobex services by number.</summary>
     <Fact>
     Public Sub InfFennobexPorNroServicio_PorNumero()

@@ -430,7 +430,7 @@ Public Class InfPlanillaFennobex
     End Sub
 
     ''' <summary>
-    ''' The title flag and order are fixed at 0 and 1. Only detalle depends on FlatCheckBox1.
+    ''' The title flag and order are fixed at 0 and 1. Only detalle depends on CheckBox1 (Detalle).
     ''' </summary>
     Private Sub infPlanillaFennobex()
         Dim mTit As Byte
@@ -439,7 +439,7 @@ Public Class InfPlanillaFennobex
         mOrden = 1
         Dim detalle As Byte
         'Detalle
-        If FlatCheckBox1.Checked Then
+        If CheckBox1.Checked Then
             detalle = 1
         Else
             detalle = 0
