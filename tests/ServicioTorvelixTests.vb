@@ -154,6 +154,35 @@ Public Class ServicioTorvelixTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Browsing from a service with a withdrawn decoder (441001) to one without (441002), of
+    ''' company 4410, empties the withdrawn grid; a click in it, then in a field, leaves the form
+    ''' working, and so does Ctrl+N (Nuevo) with the focus in that grid, then a field.
+    ''' </summary>
+    <Fact>
+    Public Sub ClicEnLaGrillaVaciadaAlRecorrer_NoTerminaElPrograma()
+        Dim servicio As Long
+        For servicio = 441001 To 441002
+            Insertar("SERVICIOANTELL", "CODSERVICIO,NUMSERVICIO,CODEMPRESA,CODSUCURSAL,CODCOMPROBANTE,CODTECNICO,CODMONEDA,FECHASERVICIO,FECHACONFORMIDAD", servicio, servicio, 4410, 440901, 440901, 440901, 440901, Date.Today, Date.Today)
+        Next
+        Insertar("RETIROMATERIALES", "CODSERVICIO,LINEANUMERO,CODPRODUCTO,CANTIDAD,COSTO", 441001, 1, 440902, 1, 250000D)
+        Using p As New Pantallas(4410)
+            Dim form As New Servicios.ServicioTorvelix
+            form.Show()
+            form.cmdPrimero.PerformClick()
+            form.Button1.PerformClick()
+            Assert.Equal(1, form.BindingContext(form.DGEquiposRetirados.DataSource).Count)
+            form.cmdSiguiente.PerformClick()
+            Assert.Equal("441002", form.TextBox14.Text)
+            Pantallas.Clic(form.DGEquiposRetirados)
+            form.TextBox16.Focus()
+            Assert.Empty(p.Mensajes)
+            form.DGEquiposRetirados.Focus()
+            Pantallas.Llamar(form, "_KeyDown", form, New KeyEventArgs(Keys.Control Or Keys.N))
+            form.TextBox16.Focus()
+        End Using
+    End Sub
+
     ''' <summary>Types a value into a field and leaves it, as Enter or a click does.</summary>
     Private Shared Sub Campo(ByVal form As Form, ByVal caja As TextBox, ByVal texto As String)
         caja.Text = texto

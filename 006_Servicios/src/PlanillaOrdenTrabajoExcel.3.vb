@@ -130,10 +130,14 @@ Partial Public Class PlanillaOrdenTrabajoExcel
         Else
             dgdetalle.TableStyles.Clear()
             dgdetalle.DataSource = Nothing
-            ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
-            dgdetalle.DataSource = New DataTable
         End If
         TextBox1.Focus()
+    End Sub
+
+    ' A grid with no data source gets an empty table when it gets or loses the focus, because Mono's
+    ' DataGrid fails there unbound.
+    Private Sub GrillaSinDatos(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgdetalle.Enter, dgdetalle.Leave
+        If CType(sender, DataGrid).DataSource Is Nothing Then CType(sender, DataGrid).DataSource = New DataTable
     End Sub
 
     ''' <summary>

@@ -378,20 +378,14 @@ Partial Public Class ServicioTorvelix
         dtDetalle.Rows.Clear()
         Me.dgDetalle.DataSource = Nothing
         Me.dgDetalle.TableStyles.Clear()
-        ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
-        Me.dgDetalle.DataSource = New DataTable
 
         dtMaterial.Rows.Clear()
         Me.DgMaterial.DataSource = Nothing
         Me.DgMaterial.TableStyles.Clear()
-        ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
-        Me.DgMaterial.DataSource = New DataTable
 
         dtEquiposRetirados.Rows.Clear()
         Me.DGEquiposRetirados.DataSource = Nothing
         Me.DGEquiposRetirados.TableStyles.Clear()
-        ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
-        Me.DGEquiposRetirados.DataSource = New DataTable
 
         Me.detIndoor.Rows.Clear()
         Me.dgIndoor.TableStyles.Clear()
@@ -433,6 +427,12 @@ Partial Public Class ServicioTorvelix
 
         End Try
 
+    End Sub
+
+    ' A grid with no data source gets an empty table when it gets or loses the focus, because Mono's
+    ' DataGrid fails there unbound.
+    Private Sub GrillaSinDatos(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDetalle.Enter, dgDetalle.Leave, DgMaterial.Enter, DgMaterial.Leave, DGEquiposRetirados.Enter, DGEquiposRetirados.Leave, dgIndoor.Enter, dgIndoor.Leave, DgIndoorRetirado.Enter, DgIndoorRetirado.Leave
+        If CType(sender, DataGrid).DataSource Is Nothing Then CType(sender, DataGrid).DataSource = New DataTable
     End Sub
 #End Region
 

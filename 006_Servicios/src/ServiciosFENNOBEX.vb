@@ -239,8 +239,6 @@ Public Class ServiciosFENNOBEX
         dtDetalle.Rows.Clear()
         dgDetalle.DataSource = Nothing
         dgDetalle.TableStyles.Clear()
-        ' An empty table, because Mono's DataGrid fails when it gets or loses the focus unbound.
-        dgDetalle.DataSource = New DataTable
         MakeTableServicioFennobex()
         Try
             ' Once the data source is cleared there may be no current row, so any exception from
@@ -248,6 +246,12 @@ Public Class ServiciosFENNOBEX
             dgDetalle.UnSelect(dgDetalle.CurrentRowIndex)
         Catch ex As Exception
         End Try
+    End Sub
+
+    ' A grid with no data source gets an empty table when it gets or loses the focus, because Mono's
+    ' DataGrid fails there unbound.
+    Private Sub GrillaSinDatos(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgDetalle.Enter, dgDetalle.Leave
+        If CType(sender, DataGrid).DataSource Is Nothing Then CType(sender, DataGrid).DataSource = New DataTable
     End Sub
 
     ''' <summary>
