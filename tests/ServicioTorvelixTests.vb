@@ -183,6 +183,23 @@ Public Class ServicioTorvelixTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' After Nuevo and an equipment line the form closes (its close box, and Esc in browse mode).
+    ''' </summary>
+    <Fact>
+    Public Sub ConUnaLinea_SeCierra()
+        Using p As New Pantallas(EMPRESA)
+            Dim form As New Servicios.ServicioTorvelix
+            form.Show()
+            form.cmdNuevo.PerformClick()
+            Campo(form, form.TextBox1, "SV9")
+            Campo(form, form.TextBox11, "GRAMPA9")
+            Pantallas.Llamar(form, "AgregarDetalle")
+            form.Close()
+            Assert.True(form.IsDisposed)
+        End Using
+    End Sub
+
     ''' <summary>Types a value into a field and leaves it, as Enter or a click does.</summary>
     Private Shared Sub Campo(ByVal form As Form, ByVal caja As TextBox, ByVal texto As String)
         caja.Text = texto

@@ -115,6 +115,9 @@ Partial Public Class ServicioTorvelix
     ''' form.
     ''' </summary>
     Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        ' Mono validates every child on closing, and a binding that LimpiarDatabinds removed still
+        ' refuses an empty amount box there; the form itself never cancels its closing.
+        e.Cancel = False
         Dim assem As System.Reflection.Assembly
         assem = System.Reflection.Assembly.GetExecutingAssembly()
         Dim loc As String = assem.Location
