@@ -200,6 +200,30 @@ Public Class ServicioTorvelixTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Shown and closed at once: no dialog, although the blank form has no date for the exchange
+    ''' rate. In edit mode Esc asks once, and No keeps the edit.
+    ''' </summary>
+    <Fact>
+    Public Sub CerrarAlAbrirYEscEnEdicion_PreguntanUnaVez()
+        Using p As New Pantallas(EMPRESA)
+            Dim form As New Servicios.ServicioTorvelix
+            form.Show()
+            form.Close()
+            Assert.Empty(p.Mensajes)
+
+            p.Respuesta = Sub(f As Form)
+                              If Pantallas.Texto(f).EndsWith("?") Then p.Mensajes.Add(Pantallas.Texto(f)) : f.DialogResult = DialogResult.No
+                          End Sub
+            form = New Servicios.ServicioTorvelix
+            form.Show()
+            form.cmdNuevo.PerformClick()
+            Pantallas.Teclear(form.TextBox1, ChrW(27))
+            Assert.Equal(New String() {"¿Desea cancelar la operación?"}, p.Mensajes)
+            Assert.True(form.cmdCancelar.Enabled)
+        End Using
+    End Sub
+
     ''' <summary>Types a value into a field and leaves it, as Enter or a click does.</summary>
     Private Shared Sub Campo(ByVal form As Form, ByVal caja As TextBox, ByVal texto As String)
         caja.Text = texto

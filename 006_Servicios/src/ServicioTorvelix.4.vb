@@ -108,6 +108,12 @@ Partial Public Class ServicioTorvelix
     End Sub
 #End Region
 
+    ' Mono validates every child when the form closes, which .NET does not do for a dialog; the
+    ' form closes without running its Validated handlers.
+    Public Overrides Function ValidateChildren() As Boolean
+        Return True
+    End Function
+
 #Region "Sub _Closing()"
     ''' <summary>
     ''' Writes the window state and colours back to ElriVo.xml on closing. Existing keys are only
@@ -115,9 +121,6 @@ Partial Public Class ServicioTorvelix
     ''' form.
     ''' </summary>
     Private Sub _Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        ' Mono validates every child on closing, and a binding that LimpiarDatabinds removed still
-        ' refuses an empty amount box there; the form itself never cancels its closing.
-        e.Cancel = False
         Dim assem As System.Reflection.Assembly
         assem = System.Reflection.Assembly.GetExecutingAssembly()
         Dim loc As String = assem.Location
@@ -659,8 +662,7 @@ Partial Public Class ServicioTorvelix
 #Region "Texto()"
     ''' <summary>
     ''' Builds the data tables that Limpiar clears, so this must run before Limpiar. It also adds
-    ''' the KeyPress handler. Calling it more than once would attach Salir again and run it twice
-    ''' per key.
+    ''' the KeyPress handler, once however often it is called.
     ''' </summary>
     Private Sub Texto()
 
@@ -739,6 +741,7 @@ Partial Public Class ServicioTorvelix
         Tool1.SetToolTip(Me.cmdUltimo, "Se ubica en el último registro")
         Tool1.SetToolTip(Me.cmdBuscar, "Busca registros")
 
+        RemoveHandler Me.KeyPress, AddressOf Salir
         AddHandler Me.KeyPress, AddressOf Salir
     End Sub
 #End Region
