@@ -98,24 +98,24 @@ namespace SentServicioFennobex
                     var loopTo = checked(DtDetalle.Rows.Count - 1);
                     for (i = 0; i <= loopTo; i++)
                     {
-                        NroSolicitud = Conversions.ToString(DtDetalle.Rows[i]["NumServicio"]);
-                        TipoSolicitud = Conversions.ToString(DtDetalle.Rows[i]["TipoSolicitud"]);
-                        RESPONSABLE = Conversions.ToString(DtDetalle.Rows[i]["RESPONSABLE"]);
-                        NroCuenta = Conversions.ToString(DtDetalle.Rows[i]["NroCuenta"]);
+                        NroSolicitud = Convert.ToString(DtDetalle.Rows[i]["NumServicio"]);
+                        TipoSolicitud = Convert.ToString(DtDetalle.Rows[i]["TipoSolicitud"]);
+                        RESPONSABLE = Convert.ToString(DtDetalle.Rows[i]["RESPONSABLE"]);
+                        NroCuenta = Convert.ToString(DtDetalle.Rows[i]["NroCuenta"]);
                         // A blank account is stored as "0" rather than an empty string.
                         if (Operators.CompareString(NroCuenta.Trim(), "", false) == 0)
                         {
                             NroCuenta = Conversions.ToString(0);
                         }
 
-                        ESTADO = Conversions.ToString(DtDetalle.Rows[i]["ESTADO"]);
-                        COSTOFIJO = Conversions.ToString(DtDetalle.Rows[i]["COSTOFIJO"]);
+                        ESTADO = Convert.ToString(DtDetalle.Rows[i]["ESTADO"]);
+                        COSTOFIJO = Convert.ToString(DtDetalle.Rows[i]["COSTOFIJO"]);
                         // The cost arrives with '.' as the thousands separator and ',' as the
                         // decimal mark. Removing dots and then turning commas into dots turns
                         // "1.234,50" into "1234.50".
                         COSTOFIJO = COSTOFIJO.Replace(".", "");
                         COSTOFIJO = COSTOFIJO.Replace(",", ".");
-                        Conformidad = Conversions.ToString(DtDetalle.Rows[i]["Conformidad"]);
+                        Conformidad = Convert.ToString(DtDetalle.Rows[i]["Conformidad"]);
                         // A cell that cannot be read as a date throws here, and the whole batch is
                         // rolled back, so no row from the sheet is kept.
                         fechaGestion = Conversions.ToDate(DtDetalle.Rows[i]["fechaGestion"]);
@@ -131,7 +131,7 @@ namespace SentServicioFennobex
                             ESTADO = ESTADO.Substring(0, 150);
                         }
 
-                        COSTOFIJO = Conversions.ToString(DtDetalle.Rows[i]["COSTOFIJO"]);
+                        COSTOFIJO = Convert.ToString(DtDetalle.Rows[i]["COSTOFIJO"]);
                         COSTOFIJO = COSTOFIJO.Replace(".", "");
                         COSTOFIJO = COSTOFIJO.Replace(",", ".");
                         sql = "";
@@ -158,10 +158,13 @@ namespace SentServicioFennobex
                         sql = sql + "				SET @CODANTELL= @EXISTE ";
                         sql = sql + "			END ";
                         sql = sql + "	 END ";
-                        sql = sql + "INSERT INTO SERVICIOFENNOBEX" + "(CODPLANILLAFENNOBEX," + "CODSERVICIO, " + "CODSERVICIOFENNOBEX, " + "NUMSERVICIO," + "CONFORMIDAD, " + "FECHAGESTION, " + "TIPOSOLICITUD, " + "NROCUENTA, " + "ESTADO, " + "COSTOFIJO, " + "COSTOESPECIAL, " + "MATERIALBASICO, " + "MATERIALADICIONAL, " + "VIATICOS, " + "PAGABLE, " + "VARIABLETIEMPO, " + "VARIABLECALIDAD," + "FECHACIERRE," + "RESPONSABLE, " + "FECHAINICIO," + "CODUSUARIO," + "CODEMPRESA," + "FECGRA) " + "VALUES(" + Conversions.ToString(MAXIMO) + ",@CODANTELL, " + "@FENNOBEX," + "@NUMSERVICIO," + " @CONFORMIDAD, " + "'" + Conversions.ToString(fechaGestion) + "', " + "@TIPOSOLICITUD, " + " @NROCUENTA, " + "@ESTADO, " + "@COSTOFIJO, 0 ,0 ,0 , 0, '',0 ,0 ," + "'" + Conversions.ToString(FechaCierre) + "', " + " @RESPONSABLE, " + "'" + Conversions.ToString(FechaInicio) + "', " + Conversions.ToString(codUsuario) + "," + Conversions.ToString(codEmpresa) + ", GETDATE())";
-                        FileSystem.FileOpen(1, "C:\\LOCO.TXT", OpenMode.Output, OpenAccess.Write, OpenShare.Default);
-                        FileSystem.WriteLine(1, sql);
-                        FileSystem.FileClose(1);
+                        sql = sql + "INSERT INTO SERVICIOFENNOBEX" + "(CODPLANILLAFENNOBEX," + "CODSERVICIO, " + "CODSERVICIOFENNOBEX, " + "NUMSERVICIO," + "CONFORMIDAD, " + "FECHAGESTION, " + "TIPOSOLICITUD, " + "NROCUENTA, " + "ESTADO, " + "COSTOFIJO, " + "COSTOESPECIAL, " + "MATERIALBASICO, " + "MATERIALADICIONAL, " + "VIATICOS, " + "PAGABLE, " + "VARIABLETIEMPO, " + "VARIABLECALIDAD," + "FECHACIERRE," + "RESPONSABLE, " + "FECHAINICIO," + "CODUSUARIO," + "CODEMPRESA," + "FECGRA) " + "VALUES(" + Conversions.ToString(MAXIMO) + ",@CODANTELL, " + "@FENNOBEX," + "@NUMSERVICIO," + " @CONFORMIDAD, " + "@FECHAGESTION, " + "@TIPOSOLICITUD, " + " @NROCUENTA, " + "@ESTADO, " + "@COSTOFIJO, 0 ,0 ,0 , 0, '',0 ,0 ," + "@FECHACIERRE, " + " @RESPONSABLE, " + "@FECHAINICIO, " + Conversions.ToString(codUsuario) + "," + Conversions.ToString(codEmpresa) + ", GETDATE())";
+                        if (i == loopTo)
+                        {
+                            FileSystem.FileOpen(1, System.IO.Path.Combine(System.IO.Path.GetTempPath(), "LOCO.TXT"), OpenMode.Output, OpenAccess.Write, OpenShare.Default);
+                            FileSystem.WriteLine(1, sql);
+                            FileSystem.FileClose(1);
+                        }
                         cmd.CommandText = sql;
                         cmd.Parameters.Clear();
                         cmd.Parameters.AddWithValue("@NUMSERVICIO", NroSolicitud ?? "");
@@ -171,6 +174,9 @@ namespace SentServicioFennobex
                         cmd.Parameters.AddWithValue("@ESTADO", ESTADO.Trim());
                         cmd.Parameters.AddWithValue("@COSTOFIJO", COSTOFIJO);
                         cmd.Parameters.AddWithValue("@RESPONSABLE", RESPONSABLE.Trim());
+                        cmd.Parameters.AddWithValue("@FECHAGESTION", fechaGestion);
+                        cmd.Parameters.AddWithValue("@FECHACIERRE", FechaCierre);
+                        cmd.Parameters.AddWithValue("@FECHAINICIO", FechaInicio);
                         cmd.ExecuteNonQuery();
                         cmd.Parameters.Clear();
                     }
