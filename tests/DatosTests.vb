@@ -89,9 +89,9 @@ Public Class DatosTests
     End Sub
 
     ''' <summary>
-    ''' A Fennobex sheet as the form builds it: both rows get one sheet number; a service number
-    ''' already in Torvelix is linked to it, a blank account is stored as "0". Deleting the sheet
-    ''' removes every row.
+    ''' A Fennobex sheet as the form builds it: its rows get one sheet number; a service number
+    ''' already in Torvelix is linked to it, a blank or null account is stored as "0". Deleting the
+    ''' sheet removes every row. A client culture that writes the month first keeps the same dates.
     ''' </summary>
     <Fact>
     Public Sub ServicioFennobex_GrabaLeeYEliminaUnaPlanilla()
@@ -103,6 +103,7 @@ Public Class DatosTests
         detalle.Columns.Add("COSTOFIJO", GetType(Double))
         detalle.Rows.Add("", "441901", "Instalacion", "CTA-1", "Cerrado", "Perez", "Conforme", "15/03/2031", "01/03/2031", "31/03/2031", 1500.5)
         detalle.Rows.Add("", "441999", "Reparacion", " ", "Cerrado", "Perez", "Conforme", "16/03/2031 10:30:00", "01/03/2031", "31/03/2031", 80)
+        detalle.Rows.Add("", "442000", "Reparacion", DBNull.Value, "Cerrado", DBNull.Value, "Conforme", "17/03/2031", "01/03/2031", "31/03/2031", 80)
 
         Dim sent As New SentServicioFennobex.ServicioFennobex
         Assert.True(sent.Insertar(detalle, 1, EMPRESA, New Date(2031, 3, 1), New Date(2031, 3, 31), 0, "441901"))
@@ -112,9 +113,25 @@ Public Class DatosTests
         Dim filas As DataRow() = sent.DsRecorrerDescripcion(planilla).Select("", "NUMSERVICIO")
         Assert.Equal("441901|441901|CTA-1|1500,50|15/03/2031|31/03/2031", String.Join("|", filas(0)("NUMSERVICIO"), filas(0)("NUMSERVICIOANTELL"), filas(0)("NROCUENTA"), CDec(filas(0)("COSTOFIJO")).ToString("0.00"), filas(0)("FECHAGESTION"), filas(0)("FECHACIERRE")))
         Assert.Equal("441999|0|0|16/03/2031", String.Join("|", filas(1)("NUMSERVICIO"), filas(1)("NUMSERVICIOANTELL"), filas(1)("NROCUENTA"), filas(1)("FECHAGESTION")))
+        Assert.Equal("442000|0|", String.Join("|", filas(2)("NUMSERVICIO"), filas(2)("NROCUENTA"), filas(2)("RESPONSABLE")))
 
         Assert.True(sent.Eliminar(planilla, "31/03/2031", "01/03/2031", 0, detalle, 1, EMPRESA, 441901))
         Assert.Equal(0, sent.DsRecorrerCodigo(EMPRESA).Rows.Count)
+
+        ' A client that writes the month first still stores the same days.
+        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+        detalle.Rows.Clear()
+        detalle.Rows.Add("", "441902", "Instalacion", "CTA-2", "Cerrado", "Perez", "Conforme", "3/5/2031", "", "", 10)
+        Try
+            Assert.True(sent.Insertar(detalle, 1, EMPRESA, New Date(2031, 3, 1), New Date(2031, 3, 31), 0, "441901"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+        planilla = sent.DsRecorrerCodigo(EMPRESA).Rows(0)("CODPLANILLAFENNOBEX")
+        filas = sent.DsRecorrerDescripcion(planilla).Select()
+        Assert.Equal("05/03/2031|31/03/2031|01/03/2031", String.Join("|", filas(0)("FECHAGESTION"), filas(0)("FECHACIERRE"), filas(0)("FECHAINICIO")))
+        Assert.True(sent.Eliminar(planilla, "31/03/2031", "01/03/2031", 0, detalle, 1, EMPRESA, 441901))
     End Sub
 
     ''' <summary>
