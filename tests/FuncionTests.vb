@@ -45,7 +45,7 @@ Public Class FuncionTests
     ''' <summary>
     ''' The slots take the callers' SQL as given: an expression column, a break-out to a second
     ''' column with a joined table cut off by "---", and a key slot of predicates cut off the same
-    ''' way (ServicioTorvelix.8:118, 123). No row gives Nothing.
+    ''' way (ServicioTorvelix.Validaciones:118, 123). No row gives Nothing.
     ''' </summary>
     <Fact>
     Public Sub Descripcion_Tabla_AceptaLosFragmentosDeLosFormularios()
@@ -60,7 +60,7 @@ Public Class FuncionTests
 
     ''' <summary>
     ''' The value for a code, 0 when there is none; the company slot may carry more predicates and
-    ''' the key slot may end in a comment (ServicioTorvelix.8:8, ServicioTorvelix.13:267).
+    ''' the key slot may end in a comment (ServicioTorvelix.Validaciones:8, ServicioTorvelix.Controles:267).
     ''' </summary>
     <Fact>
     Public Sub Validar_Tabla_DevuelveElValorOCero()

@@ -25,7 +25,7 @@ Partial Class PlanillaOrdenTrabajoExcel
     Private components As System.ComponentModel.IContainer
 
     'Los controles WinPopup1, TextBox3, 4, 5, 8, 9, 10, 13, 14, 15, 16 y 21, Fecha1, Fecha2, cmdGrabar y
-    'dgdetalle están declarados en PlanillaOrdenTrabajoExcel.2.vb.
+    'dgdetalle están declarados en PlanillaOrdenTrabajoExcel.Detalle.vb.
     Friend WithEvents Tool1 As System.Windows.Forms.ToolTip
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
