@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 ''' <summary>
-''' The report screens (J45, J49, J51-J60) driven as a user does: the criteria boxes, Mostrar, and
+''' The report screens driven as a user does: the criteria boxes, Mostrar, and
 ''' the rows of the DataSet the viewer was given (Principal.reporte), over rows of their own:
 ''' branches IN1/IN2, orders 8801/8802 and services 880001.. of company 1, in June 2032. Dates
 ''' are typed day-first, as under the es-PY setting that scripts/test gives.
@@ -44,7 +44,7 @@ Public Class InformesTests
         End Sub
     End Class
 
-    ''' <summary>J49: the pending orders of both branches by claim date, with their detail lines.</summary>
+    ''' <summary>The pending orders of both branches by claim date, with their detail lines.</summary>
     <Fact>
     Public Sub RangoOrdenTrabajoFecha_PendientesPorFechaDeReclamo()
         Using p As New Pantallas
@@ -59,7 +59,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J51: the services of the number range by service date, with their material lines.</summary>
+    ''' <summary>The services of the number range by service date, with their material lines.</summary>
     <Fact>
     Public Sub ServicioPorFecha_ServiciosDelRangoConDetalle()
         Using p As New Pantallas
@@ -72,7 +72,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J52: services in both Torvelix and Fennobex, with the cost on each side.</summary>
+    ''' <summary>Services in both Torvelix and Fennobex, with the cost on each side.</summary>
     <Fact>
     Public Sub CostoFennobexVsTorvelix_CostosDeAmbosLados()
         Using p As New Pantallas
@@ -87,7 +87,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J45: the material lines of the services of the branch range, with their amounts.</summary>
+    ''' <summary>The material lines of the services of the branch range, with their amounts.</summary>
     <Fact>
     Public Sub CostosMateriales_LineasConImporte()
         Using p As New Pantallas
@@ -100,7 +100,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J53: the services of a voucher type by conformity date.</summary>
+    ''' <summary>The services of a voucher type by conformity date.</summary>
     <Fact>
     Public Sub InfControlConformidad_PorComprobante()
         Using p As New Pantallas
@@ -112,7 +112,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J54: "Con Conformidad" keeps the services the client signed.</summary>
+    ''' <summary>"Con Conformidad" keeps the services the client signed.</summary>
     <Fact>
     Public Sub InfClienteConformidad_ConConformidad()
         Using p As New Pantallas
@@ -126,7 +126,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J55: "Resumido" counts the services per service type.</summary>
+    ''' <summary>"Resumido" counts the services per service type.</summary>
     <Fact>
     Public Sub RealizadosPorTipoServicio_ResumenPorTipo()
         Using p As New Pantallas
@@ -141,7 +141,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J56: Fennobex services by closing date, with the Torvelix number (0 when none).</summary>
+    ''' <summary>Fennobex services by closing date, with the Torvelix number (0 when none).</summary>
     <Fact>
     Public Sub InfServicioFennobex_PorFechaDeCierre()
         Using p As New Pantallas
@@ -154,7 +154,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J57: the services of one sheet.</summary>
+    ''' <summary>The services of one sheet.</summary>
     <Fact>
     Public Sub InfPlanillaFennobex_ServiciosDeLaPlanilla()
         Using p As New Pantallas
@@ -166,7 +166,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J57: the Detalle box alone chooses the detail or the summary per sheet.</summary>
+    ''' <summary>The Detalle box alone chooses the detail or the summary per sheet.</summary>
     <Fact>
     Public Sub InfPlanillaFennobex_DetalleSegunLaCasillaDetalle()
         Using p As New Pantallas
@@ -183,7 +183,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J58: Fennobex services by number.</summary>
+    ''' <summary>Fennobex services by number.</summary>
     <Fact>
     Public Sub InfFennobexPorNroServicio_PorNumero()
         Using p As New Pantallas
@@ -195,7 +195,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J59: only the Fennobex services recorded in Torvelix, with the Torvelix technician.</summary>
+    ''' <summary>Only the Fennobex services recorded in Torvelix, with the Torvelix technician.</summary>
     <Fact>
     Public Sub InfServicioFennobexEnTorvelix_SoloLosRegistrados()
         Using p As New Pantallas
@@ -208,7 +208,7 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>J60: "Solo Fennobex" keeps the Fennobex services missing from Torvelix.</summary>
+    ''' <summary>"Solo Fennobex" keeps the Fennobex services missing from Torvelix.</summary>
     <Fact>
     Public Sub InfServicioCostoFennobexEnTorvelix_SoloFennobex()
         Using p As New Pantallas
@@ -223,7 +223,7 @@ Public Class InformesTests
     End Sub
 
     ''' <summary>
-    ''' J74 from a report: "*" in a number box opens the lookup over the services of the company;
+    ''' From a report: "*" in a number box opens the lookup over the services of the company;
     ''' the row chosen puts its number in the box.
     ''' </summary>
     <Fact>

@@ -18,7 +18,7 @@ Public Class PlanillasTests
     End Sub
 
     ''' <summary>
-    ''' J36: the rows of the sheet go from the import dialog into the form's detail (a trailing
+    ''' The rows of the sheet go from the import dialog into the form's detail (a trailing
     ''' empty row is dropped, empty cells come as "" and 0), Grabar stores them as one sheet and the
     ''' form shows it back from the database; Buscar finds a service of it by its number, and
     ''' Eliminar, confirmed, deletes the whole sheet.
@@ -69,7 +69,7 @@ Public Class PlanillasTests
     End Sub
 
     ''' <summary>
-    ''' J31: Nuevo takes the orders of the sheet from the import dialog, the header codes are
+    ''' Nuevo takes the orders of the sheet from the import dialog, the header codes are
     ''' checked as typed, Grabar stores each order and the form then browses them; Buscar finds one
     ''' by its number, Modificar changes its state and observation, and Eliminar, confirmed,
     ''' deletes it and shows the other.
@@ -123,7 +123,7 @@ Public Class PlanillasTests
     End Sub
 
     ''' <summary>
-    ''' J36 opens on the stored sheet (company 4428); after Nuevo a click in the emptied grid, and
+    ''' The Fennobex form opens on the stored sheet (company 4428); after Nuevo a click in the emptied grid, and
     ''' one back in a field, leave the form working.
     ''' </summary>
     <Fact>
@@ -144,7 +144,7 @@ Public Class PlanillasTests
     End Sub
 
     ''' <summary>
-    ''' J31: after orders were imported, Nuevo with the import dialog cancelled empties the grid; a
+    ''' After orders were imported, Nuevo with the import dialog cancelled empties the grid; a
     ''' click in it, and one back in a field, leave the form working.
     ''' </summary>
     <Fact>

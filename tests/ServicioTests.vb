@@ -1,6 +1,6 @@
 ''' <summary>
-''' Saving, changing and deleting Torvelix services (SentServicioTorvelix.Servicio, J34) and storing
-''' an imported sheet of them (J37), read back by the class's own readers. Company 4405, codes
+''' Saving, changing and deleting Torvelix services (SentServicioTorvelix.Servicio) and storing
+''' an imported sheet of them, read back by the class's own readers. Company 4405, codes
 ''' 440501.., service numbers 4405... The tables have the columns the form and the dialog build; amounts are the
 ''' text the form shows.
 ''' </summary>
@@ -33,7 +33,7 @@ Public Class ServicioTests
     End Class
 
     ''' <summary>
-    ''' J34 save: header, two equipment lines, the decoder's serial, extra material and a withdrawn
+    ''' Save: header, two equipment lines, the decoder's serial, extra material and a withdrawn
     ''' decoder whose serial the depot never had. Each reader gives back what the form passed; the
     ''' installed serial leaves the stock (ESTADO 1), the withdrawn one enters the depot (ESTADO 0).
     ''' </summary>
@@ -56,7 +56,7 @@ Public Class ServicioTests
     End Sub
 
     ''' <summary>
-    ''' J34 modify and delete. The form reloads the serials, deletes one row and adds another: the
+    ''' Modify and delete. The form reloads the serials, deletes one row and adds another: the
     ''' serial taken out goes back to stock and the new one leaves it. Deleting the service removes
     ''' every line and gives all its serials back (the withdrawn one returns to the client, ESTADO 1).
     ''' </summary>
@@ -111,7 +111,7 @@ Public Class ServicioTests
     End Sub
 
     ''' <summary>
-    ''' J37: the tables the import dialog fills from a sheet (two services, the first with a
+    ''' The tables the import dialog fills from a sheet (two services, the first with a
     ''' decoder and its serial) are stored as services of voucher type OT numbered by their OT,
     ''' in the technician's depot, lines at the product's last cost, the serial out of stock.
     ''' </summary>

@@ -3,7 +3,7 @@ Imports System.Threading
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The Torvelix services form (J34) driven through its own code: a service entered and saved, shown
+''' The Torvelix services form driven through its own code: a service entered and saved, shown
 ''' again by browsing, modified and deleted. Company 4409, codes 440901.., the OT number 4409001.
 ''' </summary>
 Public Class ServicioTorvelixTests
@@ -39,7 +39,7 @@ Public Class ServicioTorvelixTests
     End Class
 
     ''' <summary>
-    ''' J34 as a user runs it: Nuevo (today's rate comes with the default currency), the header,
+    ''' As a user runs it: Nuevo (today's rate comes with the default currency), the header,
     ''' the voucher type's default material (the cable), a decoder with its serial, extra material
     ''' and a withdrawn decoder; Grabar; the service shown again by browsing, its grids usable;
     ''' modified and shown again; deleted, its serial back in stock.
