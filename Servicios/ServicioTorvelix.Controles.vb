@@ -82,7 +82,7 @@ Partial Public Class ServicioTorvelix
                 End If
 
                 Dim dtMaterialesServicio2 As New DataTable
-                Dim PrecioAlCosto As Decimal, PrecioEnDolares As Decimal, PrecioEnsCoto As Decimal, PrecioPP As Decimal, descripcionM As Decimal
+                Dim CostoProductoTecnico As Decimal, descuento As Decimal, cantidadIngresada As Decimal, precio As Decimal, total As Decimal
 
 
                 TextBox17.Tag = CodProductoValidado
@@ -103,25 +103,25 @@ Partial Public Class ServicioTorvelix
                 LimpiarDatabinds()
                 TxtMoneda12.TextoSQL(TxtMoneda12.Text)
                 TxtMoneda13.TextoSQL(TxtMoneda13.Text)
-                PrecioAlCosto = funcion.Validar_Tabla("COSTOPP", "PRODUCTOS", "CODIGOBARRA", TextBox17.Text, EmpCodigo & " AND PRODUCTOACTIVO = 1")
-                PrecioEnDolares = funcion.Descripcion_Tabla("'') AS NADA,ISNULL(D.PORCENTAJEDESCUENTO,0", "DESCUENTOPRODUCTO D, DESCUENTOCLIENTEPRODUCTO DC WHERE DC.CODDESCUENTO = D.CODDESCUENTO AND DC.CODPRODUCTO = " & TextBox17.Tag & " AND DC.CODEMPRESA = " & EmpCodigo & "--- ", "", "", EmpCodigo)
-                PrecioEnsCoto = CDec(TxtMoneda3.Text)
-                PrecioPP = CDec(TxtMoneda12.Text)
-                descripcionM = PrecioAlCosto
+                CostoProductoTecnico = funcion.Validar_Tabla("COSTOPP", "PRODUCTOS", "CODIGOBARRA", TextBox17.Text, EmpCodigo & " AND PRODUCTOACTIVO = 1")
+                descuento = funcion.Descripcion_Tabla("'') AS NADA,ISNULL(D.PORCENTAJEDESCUENTO,0", "DESCUENTOPRODUCTO D, DESCUENTOCLIENTEPRODUCTO DC WHERE DC.CODDESCUENTO = D.CODDESCUENTO AND DC.CODPRODUCTO = " & TextBox17.Tag & " AND DC.CODEMPRESA = " & EmpCodigo & "--- ", "", "", EmpCodigo)
+                cantidadIngresada = CDec(TxtMoneda3.Text)
+                precio = CDec(TxtMoneda12.Text)
+                total = CostoProductoTecnico
 
 
-                Dim CostoConsideraStockCero As String = funcion.Descripcion_Tabla("'') AS NADA,ISNULL(CANTIDAD,0", "PRODUCTOSUCURSAL", "CODPRODUCTO = " & TextBox17.Tag & " " & "AND CODSUCURSAL = " & CodTecnicoDeposito & " ---", "", EmpCodigo)
+                Dim ExistenciaProductoTecnico As String = funcion.Descripcion_Tabla("'') AS NADA,ISNULL(CANTIDAD,0", "PRODUCTOSUCURSAL", "CODPRODUCTO = " & TextBox17.Tag & " " & "AND CODSUCURSAL = " & CodTecnicoDeposito & " ---", "", EmpCodigo)
 
                 If TextBox15.Tag <> TextBox6.Tag Then
                     Dim ValorCambio As Decimal = TxtMoneda16.Text
                     Dim ValorMoneda As Decimal = TxtMoneda1.Text
 
-                    PrecioPP = PrecioPP * ValorCambio / ValorMoneda
-                    descripcionM = descripcionM * ValorCambio / ValorMoneda
+                    precio = precio * ValorCambio / ValorMoneda
+                    total = total * ValorCambio / ValorMoneda
                 End If
 
-                TxtMoneda12.TextoSQL(PrecioPP)
-                TxtMoneda8.TextoSQL(descripcionM)
+                TxtMoneda12.TextoSQL(precio)
+                TxtMoneda8.TextoSQL(total)
 
 
             Else

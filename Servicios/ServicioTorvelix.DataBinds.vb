@@ -180,13 +180,13 @@ Partial Public Class ServicioTorvelix
                     nomImpresora = funcion.Descripcion_Tabla("IMPRESORA", "DETPC", "CODSUCURSAL = " & TextBox1.Tag & " AND CODCOMPROBANTE = " & TextBox2.Tag & " AND IP", IpMaquina, EmpCodigo)
                     ' This PrintDocument exists only to check the name with IsValid. It is
                     ' disposed straight away and never prints.
-                    Dim ES_EL_PORTA As New PrintDocument()
-                    ES_EL_PORTA.PrinterSettings.PrinterName = nomImpresora
-                    If Not ES_EL_PORTA.PrinterSettings.IsValid Then
+                    Dim pruebaImpresora As New PrintDocument()
+                    pruebaImpresora.PrinterSettings.PrinterName = nomImpresora
+                    If Not pruebaImpresora.PrinterSettings.IsValid Then
                         Mensaje("La impresora especificada no es válida", Nothing)
                         nomImpresora = ""
                     End If
-                    ES_EL_PORTA.Dispose()
+                    pruebaImpresora.Dispose()
                 Else
                     Exit While
                 End If
@@ -465,7 +465,7 @@ Partial Public Class ServicioTorvelix
         If KeyAscii = 0 Then e.Handled = True
     End Sub
 
-    Private Sub TEXBOXT14_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox14.KeyPress
+    Private Sub TextBox14_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox14.KeyPress
         Dim KeyAscii As Short = CShort(Asc(e.KeyChar))
         If InStr(StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0

@@ -161,9 +161,9 @@ Partial Public Class ServicioTorvelix
     ''' Esc closes the form. Asc of the Esc character is 27, the same value as Keys.Escape.
     ''' </summary>
     Private Sub Salir(ByVal sender As Object, ByVal e As KeyPressEventArgs)
-        Dim codtasca As Short
-        codtasca = Asc(e.KeyChar)
-        Select Case codtasca
+        Dim KeyAscii As Short
+        KeyAscii = Asc(e.KeyChar)
+        Select Case KeyAscii
             Case System.Windows.Forms.Keys.Escape
                 If cmdCancelar.Enabled Then
                     Me.Cancelar()

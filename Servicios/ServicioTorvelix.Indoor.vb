@@ -163,8 +163,7 @@ Partial Public Class ServicioTorvelix
             ' (EstadoDetalle7 = 2) skips this limit because it replaces a serial rather than
             ' adding one.
             If CantidadIndoor = CantidadAux And EstadoDetalle7 = 0 Then
-                Dim msg = "La cantidad de EQUIPO cargada no puede superar a la Cantidad de existencia..."
-                Principal.Mensaje(msg, WinPopup1)
+                Principal.Mensaje("La cantidad de EQUIPO cargada no puede superar a la Cantidad de existencia...", WinPopup1)
                 detIndoor.DefaultView.RowFilter = ""
                 TextBox19.Text = ""
                 TextBox19.Focus()
@@ -177,8 +176,7 @@ Partial Public Class ServicioTorvelix
                     ' The duplicate check compares TextBox19.Tag with CODSERIEINDOOR across all
                     ' rows, whatever their product.
                     If TextBox19.Tag = detIndoor.Rows(i).Item("CodSerieIndoor") Then
-                        Dim msg = "EQUIPO ya fue cargado en el detalle..."
-                        Principal.Mensaje(msg, WinPopup1)
+                        Principal.Mensaje("EQUIPO ya fue cargado en el detalle...", WinPopup1)
                         TextBox19.Focus()
                         Exit Sub
                     End If
@@ -210,8 +208,7 @@ Partial Public Class ServicioTorvelix
             detIndoorRetirados.DefaultView.RowFilter = "CodProducto = " & TextBox17.Tag & ""
             Dim CantidadIndoor As Integer = detIndoorRetirados.DefaultView.Count
             If CantidadIndoor = CantidadAux And EstadoDetalle7 = 0 Then
-                Dim msg = "La cantidad de EQUIPO cargada no puede superar a la Cantidad de existencia..."
-                Principal.Mensaje(msg, WinPopup1)
+                Principal.Mensaje("La cantidad de EQUIPO cargada no puede superar a la Cantidad de existencia...", WinPopup1)
                 detIndoorRetirados.DefaultView.RowFilter = ""
                 TextBox18.Text = ""
                 TextBox18.Focus()
@@ -224,8 +221,7 @@ Partial Public Class ServicioTorvelix
                     ' Here duplicates are matched on the typed serial text in NUMSERIEINDOOR, not
                     ' on the serial code.
                     If TextBox18.Text = detIndoorRetirados.Rows(i).Item("NUMSERIEINDOOR") Then
-                        Dim msg = "EQUIPO ya fue cargado en el detalle..."
-                        Principal.Mensaje(msg, WinPopup1)
+                        Principal.Mensaje("EQUIPO ya fue cargado en el detalle...", WinPopup1)
                         TextBox18.Focus()
                         Exit Sub
                     End If
@@ -325,24 +321,24 @@ Partial Public Class ServicioTorvelix
 
         Dim codigo As DataColumn
 
-        Dim Descripcion As DataColumn
+        Dim numSerie As DataColumn
 
         Dim Cantidad As DataColumn
 
-        Dim CapacidadTotal As DataColumn
+        Dim desProducto As DataColumn
 
         linea = New DataColumn("LIN", GetType(Int64))
         codEquipoIndoor = New DataColumn("CODSERIEINDOOR", GetType(String))
         codigo = New DataColumn("CODPRODUCTO", GetType(String))
-        Descripcion = New DataColumn("NUMSERIEINDOOR", GetType(String))
-        CapacidadTotal = New DataColumn("DESPRODUCTO", GetType(String))
+        numSerie = New DataColumn("NUMSERIEINDOOR", GetType(String))
+        desProducto = New DataColumn("DESPRODUCTO", GetType(String))
         Cantidad = New DataColumn("CANTIDAD", GetType(String))
 
         detIndoor.Columns.Add(linea)
         detIndoor.Columns.Add(codEquipoIndoor)
-        detIndoor.Columns.Add(Descripcion)
+        detIndoor.Columns.Add(numSerie)
         detIndoor.Columns.Add(codigo)
-        detIndoor.Columns.Add(CapacidadTotal)
+        detIndoor.Columns.Add(desProducto)
         detIndoor.Columns.Add(Cantidad)
 
     End Function
@@ -361,24 +357,24 @@ Partial Public Class ServicioTorvelix
 
         Dim codigo As DataColumn
 
-        Dim Descripcion As DataColumn
+        Dim numSerie As DataColumn
 
         Dim Cantidad As DataColumn
 
-        Dim CapacidadTotal As DataColumn
+        Dim desProducto As DataColumn
 
         linea = New DataColumn("LIN", GetType(Int64))
         codEquipoIndoor = New DataColumn("CODSERIEINDOOR", GetType(String))
         codigo = New DataColumn("CODPRODUCTO", GetType(String))
-        Descripcion = New DataColumn("NUMSERIEINDOOR", GetType(String))
-        CapacidadTotal = New DataColumn("DESPRODUCTO", GetType(String))
+        numSerie = New DataColumn("NUMSERIEINDOOR", GetType(String))
+        desProducto = New DataColumn("DESPRODUCTO", GetType(String))
         Cantidad = New DataColumn("CANTIDAD", GetType(String))
 
         detIndoorRetirados.Columns.Add(linea)
         detIndoorRetirados.Columns.Add(codEquipoIndoor)
-        detIndoorRetirados.Columns.Add(Descripcion)
+        detIndoorRetirados.Columns.Add(numSerie)
         detIndoorRetirados.Columns.Add(codigo)
-        detIndoorRetirados.Columns.Add(CapacidadTotal)
+        detIndoorRetirados.Columns.Add(desProducto)
         detIndoorRetirados.Columns.Add(Cantidad)
 
     End Function
@@ -559,7 +555,7 @@ Partial Public Class ServicioTorvelix
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Dim i As Long
         Dim j As Long
-        Dim NoExisteIndoor As Long = 0
+        Dim ExisteLinea As Long = 0
         Panel9.Visible = False
         HabilitarPaneles()
         If cmdGrabar.Enabled = True Then
@@ -574,8 +570,7 @@ Partial Public Class ServicioTorvelix
         ' An empty serial list shows a warning but does not stop the accessory step below.
         If detIndoor.Rows.Count = 0 Then
             Verificar_Series()
-            Dim msg = "Debe ingresar la serie del EQUIPO"
-            Principal.Mensaje(msg, WinPopup1)
+            Principal.Mensaje("Debe ingresar la serie del EQUIPO", WinPopup1)
         End If
 
         If INSTALACION = 1 Then
@@ -583,7 +578,7 @@ Partial Public Class ServicioTorvelix
             ' Each pass loads one accessory code into TextBox11 and then matches lines on
             ' TextBox11.Tag, so it relies on the validation handler having set that Tag.
             For i = 0 To 4
-                NoExisteIndoor = 0
+                ExisteLinea = 0
                 Select Case i
                     Case Is = 0
                         AsignarDetalle("TARJETA")
@@ -602,14 +597,14 @@ Partial Public Class ServicioTorvelix
                         ' For example, a line with 1 unit and CantidadEXTRA of 1 ends with 2.
                         dtDetalle.Rows(j)("CANTIDAD") = dtDetalle.Rows(j)("CANTIDAD") + CantidadEXTRA
                         dtDetalle.Rows(j)("Costo") = dtDetalle.Rows(j)("Costo") * dtDetalle.Rows(j)("CANTIDAD")
-                        NoExisteIndoor = 1
+                        ExisteLinea = 1
                         Exit For
 
                     End If
                 Next
                 ' When no line matches, nothing is added here and focus moves to txtFocus with the
                 ' text "linea".
-                If NoExisteIndoor = 0 Then
+                If ExisteLinea = 0 Then
                     txtFocus.Text = "linea"
                     txtFocus.Focus()
                 End If

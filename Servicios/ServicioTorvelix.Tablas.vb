@@ -251,18 +251,18 @@ Partial Public Class ServicioTorvelix
         ' that sums or compares them has to parse them first.
         Dim costo As New DataColumn("COSTO", GetType(System.String))
 
-        Dim despproducto As New DataColumn("DESPRODUCTO", GetType(System.String))
+        Dim desProducto As New DataColumn("DESPRODUCTO", GetType(System.String))
 
-        Dim canproduto As New DataColumn("CANTIDAD", GetType(System.String))
+        Dim canProducto As New DataColumn("CANTIDAD", GetType(System.String))
 
         dtDetalle.Columns.Add(linea)
         dtDetalle.Columns.Add(codProducto)
         dtDetalle.Columns.Add(codLinea)
         dtDetalle.Columns.Add(codigoProducto)
-        dtDetalle.Columns.Add(despproducto)
+        dtDetalle.Columns.Add(desProducto)
         dtDetalle.Columns.Add(CodMoneda)
         dtDetalle.Columns.Add(costo)
-        dtDetalle.Columns.Add(canproduto)
+        dtDetalle.Columns.Add(canProducto)
 
     End Sub
 
@@ -279,18 +279,18 @@ Partial Public Class ServicioTorvelix
         Dim CodMoneda As New DataColumn("CODMONEDA", GetType(System.Int64))
         Dim costo As New DataColumn("COSTO", GetType(System.String))
 
-        Dim despproducto As New DataColumn("DESPRODUCTO", GetType(System.String))
+        Dim desProducto As New DataColumn("DESPRODUCTO", GetType(System.String))
 
-        Dim canproduto As New DataColumn("CANTIDAD", GetType(System.String))
+        Dim canProducto As New DataColumn("CANTIDAD", GetType(System.String))
 
         dtEquiposRetirados.Columns.Add(linea)
         dtEquiposRetirados.Columns.Add(codProducto)
         dtEquiposRetirados.Columns.Add(codLinea)
         dtEquiposRetirados.Columns.Add(codigoProducto)
-        dtEquiposRetirados.Columns.Add(despproducto)
+        dtEquiposRetirados.Columns.Add(desProducto)
         dtEquiposRetirados.Columns.Add(CodMoneda)
         dtEquiposRetirados.Columns.Add(costo)
-        dtEquiposRetirados.Columns.Add(canproduto)
+        dtEquiposRetirados.Columns.Add(canProducto)
 
     End Sub
     Private Sub MakeTableMaterial()
@@ -307,7 +307,7 @@ Partial Public Class ServicioTorvelix
 
         Dim costo As New DataColumn("COSTO", GetType(System.String))
         Dim description As New DataColumn("DESPRODUCTO", GetType(System.String))
-        Dim canproduto As New DataColumn("CANTIDAD", GetType(System.String))
+        Dim canProducto As New DataColumn("CANTIDAD", GetType(System.String))
 
         dtMaterial.Columns.Add(linea)
         dtMaterial.Columns.Add(codProducto)
@@ -315,7 +315,7 @@ Partial Public Class ServicioTorvelix
         dtMaterial.Columns.Add(description)
         dtMaterial.Columns.Add(CodMoneda)
         dtMaterial.Columns.Add(costo)
-        dtMaterial.Columns.Add(canproduto)
+        dtMaterial.Columns.Add(canProducto)
 
     End Sub
     'Detalles

@@ -3,9 +3,9 @@ Partial Public Class ServicioTorvelix
     Inherits System.Windows.Forms.Form
 
     Private Sub TextBox11_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox11.Validated
-        Dim sqlcta As Long
+        Dim CodProductoValidado As Long
         If TextBox11.Text <> "" Then
-            sqlcta = funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", TextBox11.Text, EmpCodigo & " AND PRODUCTOACTIVO = 1")
+            CodProductoValidado = funcion.Validar_Tabla("CODPRODUCTO", "PRODUCTOS", "CODIGOBARRA", TextBox11.Text, EmpCodigo & " AND PRODUCTOACTIVO = 1")
             TxtMoneda3.Text = 0
             Dim label As New Label
             Mensaje(funcion.validacion_codigo_tabla_dependiente(cmdGrabar, TextBox11, label, "CODPRODUCTO", "PRODUCTOS", "DESPRODUCTO", "CODIGOBARRA", EmpCodigo), WinPopup1)
@@ -87,7 +87,7 @@ Partial Public Class ServicioTorvelix
                 TxtMoneda3.Text = ""
             End If
 
-            If sqlcta <> 0 Then
+            If CodProductoValidado <> 0 Then
                 TxtMoneda4.ReadOnly = True
                 If estadoDetalle = 0 Then
                     Dim cantidadInicial As Decimal = 1
@@ -96,19 +96,19 @@ Partial Public Class ServicioTorvelix
                         TxtMoneda3.Text = CantidadEXTRA
                     End If
                 End If
-                Dim dtDetalle As New DataTable
-                TextBox11.Tag = sqlcta
-                dtDetalle.Rows.Clear()
-                dtDetalle = SentServicio.Productos_Datos(TextBox11.Tag, EmpCodigo, CodTecnicoDeposito, TextBox6.Tag)
+                Dim dtProducto As New DataTable
+                TextBox11.Tag = CodProductoValidado
+                dtProducto.Rows.Clear()
+                dtProducto = SentServicio.Productos_Datos(TextBox11.Tag, EmpCodigo, CodTecnicoDeposito, TextBox6.Tag)
 
                 LimpiarDatabinds()
-                TextBox8.DataBindings.Add(New Binding("Text", dtDetalle, "DESPRODUCTO"))
-                TextBox8.DataBindings.Add(New Binding("Tag", dtDetalle, "CODMONEDA"))
-                TxtMoneda4.DataBindings.Add(New Binding("Text", dtDetalle, "ULTIMOCOSTO"))
-                TxtMoneda8.DataBindings.Add(New Binding("Text", dtDetalle, "COSTOPP"))
+                TextBox8.DataBindings.Add(New Binding("Text", dtProducto, "DESPRODUCTO"))
+                TextBox8.DataBindings.Add(New Binding("Tag", dtProducto, "CODMONEDA"))
+                TxtMoneda4.DataBindings.Add(New Binding("Text", dtProducto, "ULTIMOCOSTO"))
+                TxtMoneda8.DataBindings.Add(New Binding("Text", dtProducto, "COSTOPP"))
                 DecimalMonedaProducto()
                 MonedaCotizacionProducto()
-                CODIGOLINEA.DataBindings.Add(New Binding("Text", dtDetalle, "CODLINEA"))
+                CODIGOLINEA.DataBindings.Add(New Binding("Text", dtProducto, "CODLINEA"))
                 LimpiarDatabinds()
                 TxtMoneda4.TextoSQL(TxtMoneda4.Text)
                 TxtMoneda8.TextoSQL(TxtMoneda8.Text)
@@ -272,9 +272,9 @@ Partial Public Class ServicioTorvelix
             TxtMoneda7.TextoSQL(total)
             Mensaje(funcion.validacion_codigo_tabla_dependiente(cmdGrabar, TextBox2, Label25, "CODCOMPROBANTE", "TIPOCOMPROBANTE", "DESCOMPROBANTE", "NUMTIPOCOMPRO", EmpCodigo), WinPopup1)
             INSTALACION = funcion.Validar_Tabla("INSTALACION", "TIPOCOMPROBANTE", "CODCOMPROBANTE", TextBox2.Tag, EmpCodigo)
-            Descripcion = funcion.Validar_Tabla("codproducto", "productos", "desproducto like '%decodificador%' and codproducto", TextBox11.Tag, EmpCodigo)
+            CodDecodificador = funcion.Validar_Tabla("codproducto", "productos", "desproducto like '%decodificador%' and codproducto", TextBox11.Tag, EmpCodigo)
 
-            If Descripcion > 0 Then
+            If CodDecodificador > 0 Then
                 CantidadEXTRA = TxtMoneda3.Text
             End If
 

@@ -75,7 +75,7 @@ Partial Public Class ServicioTorvelix
 	Private Linea_7 As Integer
 	Private decimales As Integer
 	Private INSTALACION As String
-	Private Descripcion As Long
+	Private CodDecodificador As Long
 	
 	''' <summary>
 	''' With WithEvents, assigning a new control to the field moves every Handles-declared handler
