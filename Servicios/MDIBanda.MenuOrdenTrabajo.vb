@@ -16,8 +16,7 @@ Partial Public Class MDIBanda
 
         ' A result of 0 means no access. Any other value lets the option open.
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            ' Style 16 is the critical-icon style of MsgBox.
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         ' Permissions are applied after the form is opened, so the buttons are set on the instance
@@ -39,7 +38,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Orden de Trabajo por Cliente"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -56,7 +55,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Autorizar Orden de Trabajo"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         ' This option opens modally with no permission call, so the access check is its only gate.
@@ -69,7 +68,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Cerrar Orden de Trabajo"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         ' Only the access check applies here. No button permissions are set for this form.
@@ -81,7 +80,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Orden de Trabajo Cerrada por Fecha"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -98,7 +97,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Orden de Trabajo Autorizada por Fecha"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -116,7 +115,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Rango de Comprobante"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         frm.ShowDialog()
@@ -190,7 +189,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Moneda"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -213,7 +212,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Cotización de Monedas"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         ' The exchange-rate form gets no button permissions, only the access check.
@@ -226,7 +225,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Consultar Orden de Trabajo"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -247,7 +246,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Pedido de Materiales"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
 
@@ -272,7 +271,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Control de Carga de Pedido de Materiales"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -288,7 +287,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Movimiento de Productos por Pedido"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -305,7 +304,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Soluciones de Orden de Trabajo"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -321,7 +320,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Mano de Obra de Orden de Trabajo"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -339,7 +338,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Devolucion de Materiales"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
 
@@ -363,7 +362,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "ControlCargaDevolucionMateriales"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)
@@ -379,7 +378,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Movimiento de Productos por Devolucion"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
 
@@ -396,7 +395,7 @@ Partial Public Class MDIBanda
         ModuloCodigo = "Consultar ESN"
 
         If sentFuncion.Entrar_OpciondeMenu(UsuCodigo, ModuloCodigo, EmpCodigo, NumSistemas) = 0 Then
-            MsgBox("Acceso Denegado", 16, "Control de Acceso")
+            MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
         AbreForm(frm)

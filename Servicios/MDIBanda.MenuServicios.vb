@@ -295,7 +295,7 @@ Partial Public Class MDIBanda
     End Sub
 
     Private Sub MenuItem13_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
-        Dim FrmInfServicioFennobex As New InfFennobexPorNroServicio()
+        Dim FrmInfFennobexPorNroServicio As New InfFennobexPorNroServicio()
         ' MenuItem25 uses this same module code, so access to both reports is granted or denied as
         ' one.
         ModuloCodigo = "Fennobex Por Número Servicio"
@@ -303,10 +303,10 @@ Partial Public Class MDIBanda
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             Exit Sub
         Else
-            AbreForm(FrmInfServicioFennobex)
+            AbreForm(FrmInfFennobexPorNroServicio)
             If Not sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, _
                     "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", _
-                    FrmInfServicioFennobex.cmdMostrar, EmpCodigo) Then
+                    FrmInfFennobexPorNroServicio.cmdMostrar, EmpCodigo) Then
 
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
             End If
@@ -314,7 +314,7 @@ Partial Public Class MDIBanda
     End Sub
 
     Private Sub MenuItem25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem25.Click
-        Dim FrmInfServicioFennobex As New InfServicioFennobexEnTorvelix()
+        Dim FrmInfServicioFennobexEnTorvelix As New InfServicioFennobexEnTorvelix()
         ' This shares "Fennobex Por Número Servicio" with MenuItem13, so both reports follow one
         ' access entry.
         ModuloCodigo = "Fennobex Por Número Servicio"
@@ -322,10 +322,10 @@ Partial Public Class MDIBanda
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Control de Acceso")
             Exit Sub
         Else
-            AbreForm(FrmInfServicioFennobex)
+            AbreForm(FrmInfServicioFennobexEnTorvelix)
             If Not sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, _
                     "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", _
-                    FrmInfServicioFennobex.cmdMostrar, EmpCodigo) Then
+                    FrmInfServicioFennobexEnTorvelix.cmdMostrar, EmpCodigo) Then
 
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Error")
             End If

@@ -22,7 +22,7 @@ Partial Public Class MDIBanda
         formulario.Show()
         Me.Refresh()
     End Sub
-    Private Sub MDIStock_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub MDIBanda_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Repaints on every resize so the background and panels are redrawn at the new size.
         Me.Refresh()
     End Sub
@@ -98,7 +98,7 @@ Partial Public Class MDIBanda
         Dim FrmForma As New AcercaDe()
         FrmForma.ShowDialog()
     End Sub
-    Private Sub MDIStock_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MDIBanda_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Brings WinPopup1 to the front so it is not covered by other controls in this window.
         Me.WinPopup1.BringToFront()
         ' MenuItem39 is shown only for level 1 and hidden for every other level.
