@@ -199,7 +199,7 @@ Public Class CostoFennobexVsTorvelix
     Private Sub cmdMostrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMostrar.Click
         If Validaciones() = True Then
             ArmarCondicion()
-            Call InfServicioFennobexEnTorvelix()
+            Call MostrarInforme()
         End If
 
 
@@ -485,7 +485,7 @@ Public Class CostoFennobexVsTorvelix
         Call Mensaje(Fecha2.Mensaje)
     End Sub
 
-    Private Sub InfServicioFennobexEnTorvelix()
+    Private Sub MostrarInforme()
         Dim conformidad, servicio As Byte
         'Fecha segun
 

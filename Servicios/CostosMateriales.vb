@@ -220,7 +220,7 @@ Public Class CostosMateriales
         ' The condition is built only after every range has passed validation.
         If Validaciones() Then
             ArmarCondicion()
-            infServicioPorFecha()
+            MostrarInforme()
         End If
 
     End Sub
@@ -551,7 +551,7 @@ Public Class CostosMateriales
     ''' The report gets the description labels for branch and voucher type, plus the raw service
     ''' numbers and date strings. The actual filtering rides in condicion.
     ''' </summary>
-    Private Sub infServicioPorFecha()
+    Private Sub MostrarInforme()
 
         Dim Inicial As Byte = 0
         Dim FInal As Byte = 0

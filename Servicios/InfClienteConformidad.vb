@@ -181,7 +181,7 @@ Public Class InfClienteConformidad
     ''' Limpiar fills the defaults before Configuraciones applies the saved window state and
     ''' colours.
     ''' </summary>
-    Private Sub ServicioPorFecha_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub InfClienteConformidad_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Call AsignarEventos(Me)
         Call Limpiar()
         Call Texto()
@@ -191,7 +191,7 @@ Public Class InfClienteConformidad
     Private Sub cmdMostrar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdMostrar.Click
         If Validaciones() = True Then
             ArmarCondicion()
-            infServicioPorFecha()
+            MostrarInforme()
         End If
     End Sub
 
@@ -506,7 +506,7 @@ Public Class InfClienteConformidad
     ''' A new viewer and report are built on every click, so each Mostrar opens its own maximized
     ''' window. The branch and voucher bounds are passed as the description labels, not the codes.
     ''' </summary>
-    Private Sub infServicioPorFecha()
+    Private Sub MostrarInforme()
         Dim Sucod As Byte = 0
         Dim Sucdo As Byte = 0
         Dim operador As Byte = 1

@@ -77,11 +77,11 @@ Public Class InfControlConformidad
                 End If
 
                 If m_Configuraciones.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(CType(m_Configuraciones.Attributes.GetNamedItem("value").Value.ToString, String))
+                    TopLeftColor.Color = Color.FromName(m_Configuraciones.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If m_Configuraciones.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(CType(m_Configuraciones.Attributes.GetNamedItem("value").Value.ToString, String))
+                    BottomRightColor.Color = Color.FromName(m_Configuraciones.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -187,7 +187,7 @@ Public Class InfControlConformidad
     ''' Limpiar sets the defaults and Texto sets the captions and hooks Esc. Configuraciones runs
     ''' last so the saved window state and colours win over the designer values.
     ''' </summary>
-    Private Sub ServicioPorFecha_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub InfControlConformidad_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call AsignarEventos(Me)
         Limpiar()
         Texto()
@@ -196,10 +196,10 @@ Public Class InfControlConformidad
 
     Private Sub cmdMostrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMostrar.Click
         ' Validaciones focuses the offending field and returns False, so no report opens.
-        ' ArmarCondicion must run before infServicioPorFecha, which reads condicion.
+        ' ArmarCondicion must run before MostrarInforme, which reads condicion.
         If Validaciones() Then
             ArmarCondicion()
-            infServicioPorFecha()
+            MostrarInforme()
         End If
     End Sub
 
@@ -502,7 +502,7 @@ Public Class InfControlConformidad
         Mensaje(Fecha2.Mensaje, Nothing)
     End Sub
 
-    Private Sub infServicioPorFecha()
+    Private Sub MostrarInforme()
         Dim EstadoDocto As Byte = 0
         Dim EstadoServi As Byte = 0
         Dim Orden As Byte = 1

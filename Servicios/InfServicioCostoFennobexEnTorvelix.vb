@@ -163,7 +163,7 @@ Public Class InfServicioCostoFennobexEnTorvelix
     ''' Order matters. Limpiar blanks the fields, Texto then sets today's dates and the default
     ''' options, and Configuraciones runs last so saved size and colours win.
     ''' </summary>
-    Private Sub InfServicioFennobexEnTorvelix_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub InfServicioCostoFennobexEnTorvelix_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call AsignarEventos(Me)
         Call Limpiar()
         Call Texto()
@@ -282,7 +282,7 @@ Public Class InfServicioCostoFennobexEnTorvelix
         Mensaje(funcion.descripcion_rango(TextBox6, Label10, "NUMSERVICIO", "SERVICIOFENNOBEX", "NUMSERVICIO", EmpCodigo))
     End Sub
 
-    Private Sub InfServicioFennobexEnTorvelix()
+    Private Sub MostrarInforme()
         Dim imprimetitulo As Byte
         ' vertodas is 1 on every call.
         Dim vertodas As Byte = 1
@@ -378,10 +378,10 @@ Public Class InfServicioCostoFennobexEnTorvelix
 
     Private Sub cmdMostrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMostrar.Click
         ' condicion must be rebuilt after validation and before the report, because
-        ' InfServicioFennobexEnTorvelix reads the field, not fresh control values.
+        ' MostrarInforme reads the field, not fresh control values.
         If Validaciones() Then
             Call ArmarCondicion()
-            Call InfServicioFennobexEnTorvelix()
+            Call MostrarInforme()
         End If
     End Sub
 

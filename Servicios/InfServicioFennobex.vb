@@ -274,7 +274,7 @@ Public Class InfServicioFennobex
     ''' Defaults are set first and Configuraciones runs last, so the saved window state and colours
     ''' override the designer values.
     ''' </summary>
-    Private Sub InfServicioConformidad_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub InfServicioFennobex_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Call Principal.AsignarEventos(Me)
         Limpiar()

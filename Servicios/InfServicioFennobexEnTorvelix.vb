@@ -266,22 +266,18 @@ Public Class InfServicioFennobexEnTorvelix
     ''' </summary>
     Private Sub TextBox5_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox5.Validated
         Dim label_descripcion As New Label
-        Dim Coma As String
-        Coma = funcion.descripcion_rango(TextBox5, label_descripcion, "NUMSERVICIO", "SERVICIOFENNOBEX", "NUMSERVICIO", EmpCodigo)
-        Mensaje(Coma)
+        Mensaje(funcion.descripcion_rango(TextBox5, label_descripcion, "NUMSERVICIO", "SERVICIOFENNOBEX", "NUMSERVICIO", EmpCodigo))
     End Sub
 
     Private Sub TextBox6_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox6.Validated
         Dim label_descripcion As New Label
-        Dim Coma2 As String
-        Coma2 = funcion.descripcion_rango(TextBox6, label_descripcion, "NUMSERVICIO", "SERVICIOFENNOBEX", "NUMSERVICIO", EmpCodigo)
-        Mensaje(Coma2)
+        Mensaje(funcion.descripcion_rango(TextBox6, label_descripcion, "NUMSERVICIO", "SERVICIOFENNOBEX", "NUMSERVICIO", EmpCodigo))
     End Sub
     ''' <summary>
     ''' tipoDesde and tipoHasta are always 1. b sends the checkbox as 1 or 0. Each call opens a new
     ''' viewer window.
     ''' </summary>
-    Private Sub f()
+    Private Sub MostrarInforme()
         Dim tipoDesde As Byte = 1
         Dim tipoHasta As Byte = 1
 
@@ -370,7 +366,7 @@ Public Class InfServicioFennobexEnTorvelix
     Private Sub cmdMostrar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMostrar.Click
         If Validaciones() Then
             ArmarCondicion()
-            Call f()
+            Call MostrarInforme()
         End If
     End Sub
     Private Sub Fecha1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Fecha1.Validated

@@ -244,7 +244,7 @@ Public Class PlanillaOrdenTrabajo
 
         If Archivos.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
-            directorio = CStr(Archivos.FileName)
+            directorio = Archivos.FileName
 
             Archivos.Dispose()
 

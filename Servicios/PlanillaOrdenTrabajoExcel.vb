@@ -8,7 +8,7 @@ Partial Public Class PlanillaOrdenTrabajoExcel
 
     Private Sub TextBox18_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox18.KeyPress
         ' This holds the typed character code, and a value of 0 later marks the key as consumed.
-        Dim KeyAscii As Int16 = CInt(Asc(e.KeyChar))
+        Dim KeyAscii As Int16 = Asc(e.KeyChar)
         ' Only characters found in StringCadena get through. Any other key is dropped by setting
         ' KeyAscii to 0.
         If InStr(StringCadena, Chr(KeyAscii)) = 0 Then
@@ -32,7 +32,7 @@ Partial Public Class PlanillaOrdenTrabajoExcel
     End Sub
 
     Private Sub TextBox19_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox19.KeyPress
-        Dim KeyAscii As Int16 = CInt(Asc(e.KeyChar))
+        Dim KeyAscii As Int16 = Asc(e.KeyChar)
         If InStr(StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
@@ -42,7 +42,7 @@ Partial Public Class PlanillaOrdenTrabajoExcel
     End Sub
 
     Private Sub TextBox20_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox20.KeyPress
-        Dim KeyAscii As Int16 = CInt(Asc(e.KeyChar))
+        Dim KeyAscii As Int16 = Asc(e.KeyChar)
         If InStr(StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else
@@ -52,7 +52,7 @@ Partial Public Class PlanillaOrdenTrabajoExcel
     End Sub
 
     Private Sub TextBox21_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox21.KeyPress
-        Dim KeyAscii As Int16 = CInt(Asc(e.KeyChar))
+        Dim KeyAscii As Int16 = Asc(e.KeyChar)
         If InStr(StringCadena, Chr(KeyAscii)) = 0 Then
             KeyAscii = 0
         Else

@@ -142,7 +142,7 @@ Public Class PlanillaServicioFennobex
 
         ' muestra el cuadro de dialogo
         If Archivos.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            directorio = CStr(Archivos.FileName)
+            directorio = Archivos.FileName
             Archivos.Dispose()
             Return True
         Else

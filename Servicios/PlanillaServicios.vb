@@ -377,7 +377,7 @@ manejador:
 
                             Select Case Codigo_Servicio
                                 Case "CABECERA"
-                                    TextoColumn = CStr(ColumName).ToUpper
+                                    TextoColumn = ColumName.ToUpper
                                     Select Case TextoColumn
                                         Case "TECNICO"
                                             CodTecnico = Principal.funcion.Validar_Tabla("CodTecnico", "OTTecnico", "DesTecnico", dtprueba.Rows(Fila).Item(ColumName), Principal.EmpCodigo)
@@ -758,7 +758,7 @@ manejador:
     ''' Limpiar runs before Configuraciones, so the currency lookup happens before the window state
     ''' and colours are restored.
     ''' </summary>
-    Private Sub PlanillaOrdenTrabajo_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PlanillaServicios_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Principal.AsignarEventos(Me)
         Limpiar()
         Configuraciones()

@@ -198,7 +198,7 @@ Public Class RealizadosPorTipoServicio
     ''' the defaults. Texto attaches the Escape handler, and Load runs once, so the handler is
     ''' attached once.
     ''' </summary>
-    Private Sub CostoFennobexVsTorvelix_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub RealizadosPorTipoServicio_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Limpiar()
         Texto()

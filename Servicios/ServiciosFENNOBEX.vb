@@ -317,7 +317,7 @@ Public Class ServiciosFENNOBEX
     ''' Limpiar and before the first data load, so the saved window state and colours apply before
     ''' records are shown.
     ''' </summary>
-    Private Sub ServicioFennobex_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ServiciosFENNOBEX_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AsignarEventos(Me)
         Texto()
         Limpiar()
