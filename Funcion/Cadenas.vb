@@ -1,5 +1,5 @@
 ''' <summary>
-''' Text helpers of the shared library. The program only creates an instance (008 Servicio) and
+''' Text helpers of the shared library. The program only creates an instance (SentServicioTorvelix.Servicio) and
 ''' calls no member.
 ''' </summary>
 Public Class Cadenas

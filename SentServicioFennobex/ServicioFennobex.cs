@@ -391,8 +391,7 @@ namespace SentServicioFennobex
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception Ex = ex;
-                Interaction.MsgBox(Ex.ToString(), MsgBoxStyle.OkOnly, null);
+                Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly, null);
                 ProjectData.ClearProjectError();
             }
             finally
@@ -423,8 +422,7 @@ namespace SentServicioFennobex
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception Ex = ex;
-                Interaction.MsgBox(Ex.ToString(), MsgBoxStyle.OkOnly, null);
+                Interaction.MsgBox(ex.ToString(), MsgBoxStyle.OkOnly, null);
                 ProjectData.ClearProjectError();
             }
             finally

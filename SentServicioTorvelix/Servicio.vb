@@ -11,7 +11,7 @@ Public Class Servicio
     Dim funcion As Funcion.Funcion = New Funcion.Funcion()
     Dim auditoria As SentAuditoria.Auditoria = New SentAuditoria.Auditoria()
 
-    Dim sentFuncion2 As New Funcion.Cadenas()
+    Dim cadenas As New Funcion.Cadenas()
 
     Dim ser As New BD.ABD()
 
