@@ -1,6 +1,7 @@
 ''' <summary>
-''' The data classes (001-005, 007, 008, 012) through the stand-in: each job of each class once, on
-''' rows of company 4419 (codes 441901.., numbers DT..).
+''' The data classes (SentReclamos, SentCeldas, SentPlan, SentServicioFennobex, SentOTFennobex,
+''' SentOrdenTrabajo, SentServicioTorvelix, SentTecnico) through the stand-in: each job of each class
+''' once, on rows of company 4419 (codes 441901.., numbers DT..).
 ''' </summary>
 Public Class DatosTests
     Implements IClassFixture(Of DatosTests.Datos)
