@@ -36,7 +36,7 @@ Public Class TipoReclamos
             ' The new key is one more than the highest key across all companies, so an empty table
             ' starts at 1. It is computed in the same batch and transaction as the insert.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
-                                  "SET @CODIGO = (SELECT ISNULL(MAX(CODTIPORECLAMO), 0) + 1 FROM TIPORECLAMO) " & _
+                                  "SET @CODIGO = (SELECT ISNULL(MAX(CODTIPORECLAMO), 0) + 1 FROM TIPORECLAMO WITH (UPDLOCK, HOLDLOCK)) " & _
                                   "INSERT INTO TIPORECLAMO(CODTIPORECLAMO, NUMTIPORECLAMO, DESTIPORECLAMO, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                                   "VALUES(@CODIGO, @NUMTIPORECLAMO, @DESTIPORECLAMO, " & codUsuario & ", " & CStr(codEmpresa) & ", GETDATE() )"
             cmd.CommandText = sql
@@ -168,6 +168,7 @@ Public Class TipoReclamos
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
 
         Finally
             ser.Cerrar(sqlc)
@@ -193,6 +194,7 @@ Public Class TipoReclamos
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            MsgBox(ex.ToString)
 
         Finally
             ser.Cerrar(sqlc)
