@@ -30,7 +30,7 @@ Public Class Celdas
             sql = ""
             'el sgte sql es para obtener el max(codigo)+1
             sql = "DECLARE @CODIGO AS NUMERIC(18) " &
-                "SET @CODIGO = (SELECT ISNULL(MAX(CODCELDA), 0) + 1 FROM CELDAASIGNADA) " &
+                "SET @CODIGO = (SELECT ISNULL(MAX(CODCELDA), 0) + 1 FROM CELDAASIGNADA WITH (UPDLOCK, HOLDLOCK)) " &
                 "INSERT INTO CELDAASIGNADA(CODCELDA, NUMCELDA, DESCELDA, CODUSUARIO, CODEMPRESA, FECGRA) " &
                 "VALUES(@CODIGO, @NUMCELDA, @DESCELDA, " & codUsuario & ", " & codEmpresa & ", GETDATE() )"
             cmd.CommandText = sql
@@ -143,6 +143,7 @@ Public Class Celdas
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
 
         Finally
             ser.Cerrar(sqlc)
@@ -165,6 +166,7 @@ Public Class Celdas
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            MsgBox(ex.ToString)
 
         Finally
             ser.Cerrar(sqlc)
