@@ -41,7 +41,7 @@ Public Class Plan
             ' The new key is the highest existing CODPLANCLIENTE plus one, e.g. 41 gives 42; an
             ' empty table gives 1.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " &
-                  "SET @CODIGO = (SELECT ISNULL(MAX(CODPLANCLIENTE), 0) + 1 FROM PLANCLIENTES) " &
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODPLANCLIENTE), 0) + 1 FROM PLANCLIENTES WITH (UPDLOCK, HOLDLOCK)) " &
                   "INSERT INTO PLANCLIENTES(CODPLANCLIENTE, NUMPLANCLIENTE, DESPLANCLIENTE, CODUSUARIO, CODEMPRESA, FECGRA) " &
                   "VALUES(@CODIGO, @NUMPLANCLIENTE, @DESPLANCLIENTE, " & codUsuario & ", " & codEmpresa & ", GETDATE() )"
 
@@ -171,6 +171,7 @@ Public Class Plan
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             Call Me.ser.Cerrar(Me.sqlc)
         End Try
@@ -190,6 +191,7 @@ Public Class Plan
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             Call Me.ser.Cerrar(Me.sqlc)
         End Try
