@@ -166,12 +166,12 @@ Public Class Orden
                 TipoReclamo = dtDetalle.Rows(i).Item("TIPOSERVICIO")
                 TipoReclamo = TipoReclamo.Replace("'", "´")
 
-                ' Only when this lookup yields a value above 1 are TipoServicios and codTiposerv
+                ' Only when this lookup yields a value above 0 are TipoServicios and codTiposerv
                 ' taken from the current row. Otherwise both keep what an earlier row or the
                 ' caller's argument left in them.
                 Dim tipo As String = funcion.Descripcion_Tabla("CODTIPOSERV", "TIPOSERVICIO", "DESTIPOSERV", dtDetalle.Rows(i).Item("TIPOSERVICIO"), CODEMPRESA)
 
-                If tipo > 1 Then
+                If Val(tipo) > 0 Then
                     TipoServicios = dtDetalle.Rows(i).Item("TIPOSERVICIO")
                     ' TipoReclamo already holds this cell with apostrophes replaced, so this
                     ' overwrites the assignment above with the same text.
@@ -229,7 +229,7 @@ Public Class Orden
                       "SET @NUMORDEN = (SELECT MAX(OT.NUMORDENTRABAJO) FROM ORDENTRABAJO OT " & _
                       "WHERE OT.NUMORDENTRABAJO = (SELECT NUMORDENTRABAJO FROM ORDENTRABAJO " & _
                       "WHERE NUMORDENTRABAJO = @NROORDEN))" & _
-                      "SET @CODIGO = (SELECT ISNULL(MAX(CODORDENTRABAJO), 0) + 1 FROM ORDENTRABAJO)" & _
+                      "SET @CODIGO = (SELECT ISNULL(MAX(CODORDENTRABAJO), 0) + 1 FROM ORDENTRABAJO WITH (UPDLOCK, HOLDLOCK))" & _
                       " BEGIN   IF @NUMORDEN = @NROORDEN " & vbTab & _
                       "BEGIN        UPDATE ORDENTRABAJO SET CODTIPOSERV = @CODTIPOSERV,        " & _
                       "CODUSUARIO = " & CODUSUARIO & ",        CODPLANCLIENTE = @CODPLANCLIENTE, " & _
@@ -419,7 +419,7 @@ Public Class Orden
         da = New SqlClient.SqlDataAdapter
         sql = ""
         ' codigo is matched against CODEMPRESA, so this returns every order code of one company.
-        ' Errors are swallowed, and the table holds whatever rows were filled before the failure.
+        ' Errors are shown, and the table holds whatever rows were filled before the failure.
         sql = "SELECT CODORDENTRABAJO FROM ORDENTRABAJO WHERE CODEMPRESA = " & codigo & " "
         Try
             cmd.Connection = sqlc
@@ -427,6 +427,7 @@ Public Class Orden
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
