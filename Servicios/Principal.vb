@@ -214,4 +214,14 @@ Public Module Principal
         MsgBox(lista, MsgBoxStyle.Information, "Módulos - " & UsuDescripcion)
     End Sub
 
+    ''' <summary>
+    ''' The colour that a form keeps in ElriVo.xml under its Color.Name: a known colour by that name,
+    ''' any other by the ARGB value in hexadecimal that Name gives for it.
+    ''' </summary>
+    Public Function ColorDesdeNombre(ByVal nombre As String) As Color
+        Dim argb As Integer
+        If Not Color.FromName(nombre).IsKnownColor AndAlso Integer.TryParse(nombre, Globalization.NumberStyles.HexNumber, Nothing, argb) Then Return Color.FromArgb(argb)
+        Return Color.FromName(nombre)
+    End Function
+
 End Module
