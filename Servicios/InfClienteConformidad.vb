@@ -13,7 +13,7 @@ Public Class InfClienteConformidad
 
     ''' <summary>
     ''' Color1 and Color2 are only set here, and _Closing writes them back to the settings file. The
-    ''' colour name, such as "Moccasin", is read back through Color.FromName.
+    ''' colour name, such as "Moccasin", is read back through ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
@@ -75,11 +75,11 @@ Public Class InfClienteConformidad
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
 
-                    TopLeftColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
 
-                    BottomRightColor.Color = Color.FromName(Nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(Nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
@@ -624,7 +624,7 @@ Public Class InfClienteConformidad
         End If
 
         If RadioButton3.Checked = True Then
-            condicion += " AND ( (LTRIM(RTRIM(SA.NOMBRECONFORMIDADCLIE))) = ' ' OR (LTRIM(RTRIM(SA.NOMBRECONFORMIDADCLIE))) <> ' ' ) "
+            condicion += " AND ( (LTRIM(RTRIM(SA.NOMBRECONFORMIDADCLIE))) = ' ' OR (LTRIM(RTRIM(SA.NOMBRECONFORMIDADCLIE))) <> ' ' OR SA.NOMBRECONFORMIDADCLIE IS NULL ) "
         End If
 
     End Sub
