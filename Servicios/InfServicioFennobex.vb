@@ -30,8 +30,8 @@ Public Class InfServicioFennobex
     Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Refresh()
-        ' Only named colours round-trip through the settings file. Color.Name of a custom colour
-        ' is its hex ARGB text, which Color.FromName does not resolve back.
+        ' Color.Name of a custom colour is its hex ARGB text, which Configuraciones reads back
+        ' as ARGB when Color.FromName does not resolve it.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
 
@@ -109,12 +109,12 @@ Public Class InfServicioFennobex
                 End If
                 'MATIZ1
                 If xmlnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorDesdeNombre(xmlnode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 'MATIZ 2
 
                 If xmlnode.Attributes.GetNamedItem("key").Value = Me.Name.ToString() & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(xmlnode.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorDesdeNombre(xmlnode.Attributes.GetNamedItem("value").Value.ToString())
                 End If
 
             End If
