@@ -15,7 +15,7 @@ Public Class InfServicioFennobexEnTorvelix
     Dim Color1 As String
     Dim Color2 As String
     ''' <summary>
-    ''' Refresh repaints the gradient at once. The colour name is stored so that Color.FromName in
+    ''' Refresh repaints the gradient at once. The colour name is stored so that ColorDesdeNombre in
     ''' Configuraciones can read it back, e.g. Moccasin is saved as "Moccasin".
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -75,10 +75,10 @@ Public Class InfServicioFennobexEnTorvelix
                     End If
                 End If
                 If Maitre.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(Maitre.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(Maitre.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If Maitre.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(Maitre.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(Maitre.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
             End If
