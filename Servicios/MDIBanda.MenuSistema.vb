@@ -51,6 +51,7 @@ Partial Public Class MDIBanda
         If UsuNivel = 1 Then
             FrmForma.ShowDialog()
         End If
+        FrmForma.Dispose()
     End Sub
     Private Sub MenuEmp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuEmp.Click
         Dim FrmForma As New Empresa()
@@ -97,6 +98,7 @@ Partial Public Class MDIBanda
     Private Sub MenuAcercaDe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuAcercaDe.Click
         Dim FrmForma As New AcercaDe()
         FrmForma.ShowDialog()
+        FrmForma.Dispose()
     End Sub
     Private Sub MDIBanda_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Brings WinPopup1 to the front so it is not covered by other controls in this window.
@@ -208,12 +210,13 @@ Partial Public Class MDIBanda
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
         Else
             ' Ciudad opens as a modal dialog, not as an MDI child, so AbreForm's duplicate check
-            ' does not apply. The permission call runs only after the dialog has closed.
-            FrmForma.ShowDialog()
+            ' does not apply. The permission call runs before the dialog is shown.
             If sentFuncion.Otorgarpermisos_sin_reporte(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", "USUARIO", "SISTEMAS", "MODULOUSUARIO", FrmForma.cmdAnterior, FrmForma.cmdPrimero, FrmForma.cmdSiguiente, FrmForma.cmdUltimo, FrmForma.cmdEliminar, FrmForma.cmdBuscar, FrmForma.cmdNuevo, FrmForma.cmdModificar, EmpCodigo) = False Then
                 MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
             End If
+            FrmForma.ShowDialog()
         End If
+        FrmForma.Dispose()
     End Sub
     Private Sub MenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem22.Click
         Dim FrmForma As New Sucursal()
