@@ -198,6 +198,7 @@ Partial Public Class MDIBanda
             ' This runs even after a failed rights call, so the dialog still opens after the
             ' permission message.
             FrmServiciosTorvelix.ShowDialog()
+            FrmServiciosTorvelix.Dispose()
         End If
     End Sub
 #End Region
@@ -228,6 +229,7 @@ Partial Public Class MDIBanda
 
             End If
             FrmServiciosFennobex.ShowDialog()
+            FrmServiciosFennobex.Dispose()
 
         End If
     End Sub
@@ -425,6 +427,7 @@ Partial Public Class MDIBanda
             ' This is a modal call. The handler waits here until the user closes the form, and it
             ' shows even when the rights call above failed.
             FrmPlanillaOrdenTrabajoExcel.ShowDialog()
+            FrmPlanillaOrdenTrabajoExcel.Dispose()
         End If
     End Sub
 
