@@ -114,13 +114,13 @@ handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
                 If nodo2.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
 
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodo2.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(nodo2.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If nodo2.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
 
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodo2.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(nodo2.Attributes.GetNamedItem("value").Value.ToString)
 
 
                 End If
@@ -469,6 +469,7 @@ handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(Val(TextBox1.Tag))
         Else
             Limpiar()
             VerificarDatos()
@@ -566,7 +567,7 @@ handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
         Loop
 
-        Me.BindingContext(dtCodigo).Position = RowNum - 1
+        If Campo_clave_tablas <> 0 Then Me.BindingContext(dtCodigo).Position = RowNum - 1
 
 
     End Sub
@@ -711,7 +712,7 @@ handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
 
             ' Answering 2 selects numeric order; any other numeric answer selects alphabetical.
             ' The choice lasts only while the form is open.
-            Select Case valor
+            Select Case Val(valor)
                 Case 2
                     tipo = 1
                 Case Else
