@@ -123,13 +123,13 @@ Public Class PlanillaOrdenTrabajo
 
                 If nodeList.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
 
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodeList.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(nodeList.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
 
                 If nodeList.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
 
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodeList.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(nodeList.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
             End If
@@ -213,11 +213,8 @@ Public Class PlanillaOrdenTrabajo
         Me.FlatComboBox1.Items.Clear()
         Me.TextBox1.Text = directorio
         If directorio <> "" Then
-            ' Join makes this handler wait until the worker thread has filled the sheet list, so
-            ' the combo box is populated before focus moves to it.
-            Dim subTLeerN As New Thread(AddressOf LeerOtroT)
-            subTLeerN.Start()
-            subTLeerN.Join()
+            ' The sheet list is filled before focus moves to it.
+            LeerOtroT()
             Me.Refresh()
         End If
         Me.FlatComboBox1.Focus()
@@ -263,6 +260,8 @@ Public Class PlanillaOrdenTrabajo
 
         Dim xlApp As Object
         Dim xlHoja As Object
+
+        On Error GoTo err_Leerotro
 
         xlApp = CreateObject("Excel.Application")
 
@@ -359,7 +358,7 @@ ErrorHandlerConn:
 
     ''' <summary>
     ''' Answering No only clears the path and sheet. Answering Yes requires both to be filled, runs
-    ''' the import on a worker thread, waits for it, then closes the dialog with OK.
+    ''' the import, then closes the dialog with OK.
     ''' </summary>
     Private Sub cmdAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAceptar.Click
         Dim stat As MsgBoxResult
@@ -380,10 +379,7 @@ ErrorHandlerConn:
 
                 Me.Cursor = Cursors.WaitCursor
 
-                Dim subTLee As New Thread(AddressOf LeerArchivoT)
-
-                subTLee.Start()
-                subTLee.Join()
+                LeerArchivoT()
 
                 Me.Cursor = Cursors.Default
 
@@ -438,8 +434,6 @@ ErrorHandlerConn:
 
         ' The range is passed as an empty string.
         dtGestionT = SentOrdenTrabajo.Importar(libro, hoja, rango)
-
-        CheckForIllegalCrossThreadCalls = False
 
         Try
 
@@ -549,6 +543,7 @@ ErrorHandlerConn:
                         dieciseis = CStr(dtGestionT.Rows(i).Item(15))
                     End If
 
+                    subTeste2 = 0
                     cantar = dtFennobex.Rows.Count
 
                     ' K runs from 1, so K - 1 is the zero-based row index. An empty table skips
@@ -564,9 +559,13 @@ ErrorHandlerConn:
                     ' Rows whose code Validar_Tabla finds for the company are counted in CONT and
                     ' not added. CONT is never reset here, so it accumulates over repeated imports
                     ' on the same form.
-                    If Principal.funcion.Validar_Tabla("CODORDENTRABAJO", "ORDENTRABAJO", "NUMORDENTRABAJO", uno, CStr(Principal.EmpCodigo)) > 0 Then
+                    If subTeste2 = 1 Then
+                        ' The code is already in the imported table, so the row is not added again.
+                        subTeste1 = subTeste1 + 1
+                    ElseIf Principal.funcion.Validar_Tabla("CODORDENTRABAJO", "ORDENTRABAJO", "NUMORDENTRABAJO", uno, CStr(Principal.EmpCodigo)) > 0 Then
 
                         CONT = CONT + 1
+                        subTeste1 = subTeste1 + 1
 
                     Else
 
@@ -721,10 +720,9 @@ ErrorHandlerConn:
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
 
         directorio = TextBox1.Text
+        Me.FlatComboBox1.Items.Clear()
         If directorio <> "" Then
-            Dim subTLeerN As New Thread(AddressOf LeerOtroT)
-            subTLeerN.Start()
-            subTLeerN.Join()
+            LeerOtroT()
             Me.Refresh()
         End If
         Me.FlatComboBox1.Focus()
