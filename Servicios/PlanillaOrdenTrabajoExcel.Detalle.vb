@@ -163,7 +163,7 @@ Partial Public Class PlanillaOrdenTrabajoExcel
         For f = 1 To dtCodigo.Rows.Count
             If dtCodigo.Rows(f - 1)("codOrdenTrabajo") = MdBuscador.Campo_clave_tablas Then Exit For
         Next
-        BindingContext.Item(dtCodigo).Position = f - 1
+        If f <= dtCodigo.Rows.Count Then BindingContext.Item(dtCodigo).Position = f - 1
     End Sub
 
     Private Sub Volcar2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Volcar2.Click
