@@ -63,7 +63,7 @@ Public Class PlanillaServicios
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
         Me.Refresh()
-        ' These names are saved on closing and read back with Color.FromName in Configuraciones.
+        ' These names are saved on closing and read back in Configuraciones.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -118,10 +118,10 @@ Public Class PlanillaServicios
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color() = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color() = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color() = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color() = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next nodo
@@ -193,10 +193,8 @@ Public Class PlanillaServicios
         FlatComboBox1.Items.Clear()
         TextBox1.Text = directorio
         If directorio <> "" Then
-            ' Join waits for the sheet list to be filled before the form is refreshed.
-            Dim t As New Threading.Thread(AddressOf LeerOtroT)
-            t.Start()
-            t.Join()
+            ' The sheet list is filled before the form is refreshed.
+            LeerOtroT()
             Me.Refresh()
         End If
         FlatComboBox1.Focus()
@@ -224,6 +222,7 @@ Public Class PlanillaServicios
         Dim WrkB As Object
         Dim Libro As Object
 
+        On Error GoTo err_Leerotro
         Me.Refresh()
         XL = CreateObject("Excel.Application")
         With XL
@@ -246,6 +245,7 @@ Public Class PlanillaServicios
         ' in the workbook.
         FlatComboBox1.SelectedIndex = 0
         Exit Sub
+err_Leerotro:
         MsgBox(Err.Description)
         On Error Resume Next
         XL.Quit()
@@ -313,11 +313,8 @@ manejador:
                 Exit Sub
             End If
             Me.Cursor = Cursors.WaitCursor
-            ' Join blocks the form until the import returns, so the cursor reset and clearing
-            ' below always run after it.
-            Dim t2 As New Threading.Thread(AddressOf LeerArchivoT)
-            t2.Start()
-            t2.Join()
+            ' The import returns before the cursor reset and clearing below run.
+            LeerArchivoT()
             Me.Cursor = System.Windows.Forms.Cursors.Default
             TextBox1.Text = ""
 
@@ -345,11 +342,16 @@ manejador:
         Dim Producto As String
         Dim datos As String
         Dim dtprueba As New DataTable
+        Dim FilasDetalle As Integer
+        Dim FilasIndoor As Integer
         ' New service codes continue from the current maximum. If the highest CodServicio is 120,
         ' the first accepted row gets 121 and the next gets 122.
         Dim CodDetalle As Long = Principal.funcion.Maximo("CodServicio", "SERVICIOANTELL")
         CodDetalle += 1
         dtprueba.Clear()
+        dtCabecera.Rows.Clear()
+        dtDetalle.Rows.Clear()
+        dtIndoor.Rows.Clear()
         dtprueba = SentServicio.Importar(libro, hoja, rango)
         Try
             If dtprueba.Rows.Count > 0 Then
@@ -365,6 +367,10 @@ manejador:
                         ' Orden is cleared for each row. An unknown technician, work order or
                         ' product sets it to 1, and then no header row is added for that row.
                         Orden = 0
+                        FilasDetalle = dtDetalle.Rows.Count
+                        FilasIndoor = dtIndoor.Rows.Count
+                        Certificacion = Nothing
+                        Contrato = Nothing
                         ' CodDetalle only advances when a header row is added, so a rejected row's
                         ' code is reused by the next row.
                         CodServicio = CodDetalle
@@ -407,9 +413,8 @@ manejador:
                                                 Certificacion = dtprueba.Rows(Fila).Item(ColumName)
                                             End If
                                         Case "EMPINSTALADORA"
-                                            ' This replaces the company code used by every later
-                                            ' lookup and by the final insert.
-                                            Principal.EmpCodigo = dtprueba.Rows(Fila).Item(ColumName)
+                                            ' This fills the installer field of the header row.
+                                            EmpInstaladora = dtprueba.Rows(Fila).Item(ColumName) & ""
                                         Case "CONTRATO"
                                             If Not IsDBNull(dtprueba.Rows(Fila).Item(ColumName)) Then
                                                 Contrato = dtprueba.Rows(Fila).Item(ColumName)
@@ -480,6 +485,13 @@ manejador:
 
                             Call MakeDataSetCabecera()
                             CodDetalle = CodDetalle + 1
+                        Else
+                            While dtDetalle.Rows.Count > FilasDetalle
+                                dtDetalle.Rows.RemoveAt(dtDetalle.Rows.Count - 1)
+                            End While
+                            While dtIndoor.Rows.Count > FilasIndoor
+                                dtIndoor.Rows.RemoveAt(dtIndoor.Rows.Count - 1)
+                            End While
                         End If
                     End If
                 Next Fila
@@ -521,6 +533,7 @@ manejador:
 
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub Mensajes(ByVal mensaje_desplegar As String)
@@ -744,11 +757,9 @@ manejador:
     ''' </summary>
     Private Sub TextBox1_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.Validated
         directorio = TextBox1.Text
-
+        FlatComboBox1.Items.Clear()
         If directorio <> "" Then
-            Dim t As New Threading.Thread(AddressOf LeerOtroT)
-            t.Start()
-            t.Join()
+            LeerOtroT()
             Me.Refresh()
         End If
         FlatComboBox1.Focus()
