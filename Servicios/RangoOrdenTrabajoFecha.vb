@@ -15,7 +15,7 @@ Public Class RangoOrdenTrabajoFecha
 
     ''' <summary>
     ''' Color.Name gives a known colour's name or its hex ARGB text. That name is what gets saved,
-    ''' and Configuraciones reads it back with Color.FromName.
+    ''' and Configuraciones reads it back by name, or as hex ARGB text when it is not a known name.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Repaints so the gradient shows the new colour at once.
@@ -87,10 +87,10 @@ Public Class RangoOrdenTrabajoFecha
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString() + "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -453,7 +453,7 @@ Public Class RangoOrdenTrabajoFecha
                 Fecha1.Focus()
             End If
             If tecla = 42 Then 'Presiono *
-                Buscar_Tabla("ordentrabajo", "nombreCliente", "CODordentrabajo", "NUMordentrabajo", "Buscar Nro. de Orden", "", "", "", "", "", "", "", "", "", "", "", "")
+                Buscar_Tabla("OTTECNICO", "DESTECNICO", "CODTECNICO", "NUMTECNICO", "Buscar Tecnico", "", "", "", "", "", "", "", "", "", "", "", "")
                 If Campo_clave_tablas <> 0 Then
                     TextBox10.Tag = Campo_clave_tablas
                     TextBox10.Text = Campo_numero_tablas
@@ -820,7 +820,7 @@ Public Class RangoOrdenTrabajoFecha
             condicion = condicion & "AND OT.NUMORDENTRABAJO <= " & Val(TextBox6.Text) & " "
         End If
         If TextBox9.Text.Length <> 0 And TextBox10.Text.Length <> 0 Then
-            condicion = condicion & "AND OT.OTT.NUMTECNICO >= '" + Replace(TextBox9.Text, "'", "''") + "' AND OTT.NUMTECNICO <= '" + Replace(TextBox10.Text, "'", "''") & "' "
+            condicion = condicion & "AND OTT.NUMTECNICO >= '" + Replace(TextBox9.Text, "'", "''") + "' AND OTT.NUMTECNICO <= '" + Replace(TextBox10.Text, "'", "''") & "' "
         End If
         If TextBox9.Text.Length <> 0 And TextBox10.Text.Length = 0 Then
             condicion = condicion & "AND OTT.NUMTECNICO >= '" + Replace(TextBox9.Text, "'", "''") & "'"
