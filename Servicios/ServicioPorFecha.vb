@@ -70,10 +70,10 @@ Public Class ServicioPorFecha
                     End If
                 End If
                 If cfgNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    Me.TopLeftColor.Color = Color.FromName(cfgNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(cfgNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If cfgNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    Me.BottomRightColor.Color = Color.FromName(cfgNode.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(cfgNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -346,7 +346,7 @@ Public Class ServicioPorFecha
         Else
             If keyascii = 13 Then TextBox10.Focus()
             If keyascii = 42 Then
-                Buscar_Tabla("OTTECNICO", "DESTECNICO", "CODTECNICO", "NUMTECNICO", "Buscar Recepción", "RECEPCION = 0 AND CODEMPRESA = ", "", "", "", "", "", "", "", "", "", "", "")
+                Buscar_Tabla("OTTECNICO", "DESTECNICO", "CODTECNICO", "NUMTECNICO", "Buscar Recepción", "RECEPCION = 1 AND CODEMPRESA = ", "", "", "", "", "", "", "", "", "", "", "")
                 If Campo_clave_tablas <> 0 Then
                     TextBox9.Tag = Campo_clave_tablas
                     TextBox9.Text = Campo_numero_tablas
@@ -366,7 +366,7 @@ Public Class ServicioPorFecha
         Else
             If keyascii = 13 Then Fecha1.Focus()
             If keyascii = 42 Then
-                Buscar_Tabla("OTTECNICO", "DESTECNICO", "CODTECNICO", "NUMTECNICO", "Buscar Recepción", "RECEPCION = 0 AND CODEMPRESA = ", "", "", "", "", "", "", "", "", "", "", "")
+                Buscar_Tabla("OTTECNICO", "DESTECNICO", "CODTECNICO", "NUMTECNICO", "Buscar Recepción", "RECEPCION = 1 AND CODEMPRESA = ", "", "", "", "", "", "", "", "", "", "", "")
                 If Campo_clave_tablas <> 0 Then
                     TextBox10.Tag = Campo_clave_tablas
                     TextBox10.Text = Campo_numero_tablas
