@@ -282,8 +282,8 @@ Partial Public Class ServicioTorvelix
                 Dim codProducto As String
                 ' The product code is read before Delete, because a deleted row can no longer be
                 ' read.
-                codProducto = dtDetalle.Rows(pase2).Item("CODPRODUCTO")
                 Try
+                    codProducto = dtDetalle.Rows(pase2).Item("CODPRODUCTO")
                     dtDetalle.Rows(paso).Delete()
                 Catch ex As Exception
                     Mensaje("Seleccione una Linea!", WinPopup1)
@@ -376,9 +376,9 @@ Partial Public Class ServicioTorvelix
                 Linea = 0
                 Dim codProducto As String
                 ' Read before Delete, as in EliminarDetalle.
-                codProducto = dtEquiposRetirados.Rows(pase2).Item("CODPRODUCTO")
 
                 Try
+                    codProducto = dtEquiposRetirados.Rows(pase2).Item("CODPRODUCTO")
                     dtEquiposRetirados.Rows(paso).Delete()
                 Catch ex As Exception
                     Mensaje("Seleccione una Linea!", WinPopup1)
