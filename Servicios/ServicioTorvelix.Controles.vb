@@ -47,7 +47,7 @@ Partial Public Class ServicioTorvelix
                     Next
                 Else
                     For i As Integer = 0 To dtEquiposRetirados.Rows.Count - 1
-                        If dtEquiposRetirados.Rows(i).Item("CODIGOBARRA") = TextBox17.Text And Not linea = i Then
+                        If dtEquiposRetirados.Rows(i).Item("CODIGOBARRA") = TextBox17.Text And Not linea = i + 1 Then
                             Mensaje("Este material ya fue ingresado...", WinPopup1)
                             agregarNuevoDetalleRetirado()
                             TextBox17.Focus()
@@ -55,7 +55,7 @@ Partial Public Class ServicioTorvelix
                         End If
                     Next
                     For i As Integer = 0 To dtEquiposRetirados.Rows.Count - 1
-                        If dtEquiposRetirados.Rows(i).Item("CODIGOBARRA") = TextBox17.Text Then
+                        If dtEquiposRetirados.Rows(i).Item("CODIGOBARRA") = TextBox17.Text And Not linea = i + 1 Then
                             Mensaje("Este material ya fue ingresado...", WinPopup1)
                             agregarNuevoDetalleRetirado()
                             TextBox17.Focus()
@@ -95,7 +95,7 @@ Partial Public Class ServicioTorvelix
                 TextBox15.DataBindings.Add(New Binding("Tag", dtMaterialesServicio2, "CODMONEDA"))
                 TxtMoneda12.DataBindings.Add(New Binding("Text", dtMaterialesServicio2, "ULTIMOCOSTO"))
                 TxtMoneda13.DataBindings.Add(New Binding("Text", dtMaterialesServicio2, "COSTOPP"))
-                TxtMoneda12.Tag = funcion.Validar_Tabla("CODMONEDA", "PRODUCTOS", "CODPRODUCTO", TxtMoneda12.Tag, EmpCodigo)
+                TxtMoneda12.Tag = funcion.Validar_Tabla("CODMONEDA", "PRODUCTOS", "CODPRODUCTO", TextBox17.Tag, EmpCodigo)
                 DecimalMonedaProducto()
                 DecimalMonedaProducto()
                 CODIGOLINEA.DataBindings.Add(New Binding("Text", dtMaterialesServicio2, "CODLINEA"))
@@ -274,7 +274,6 @@ Partial Public Class ServicioTorvelix
             Else
                 CargarIndoorRetirado()
             End If
-            CargarIndoorRetirado()
 
         End If
     End Sub
@@ -313,6 +312,7 @@ Partial Public Class ServicioTorvelix
 
 
             For i = 0 To 4
+                hay = 0
                 Select Case i
                     Case 0
                         AsignarDetalle("TARJETA")
@@ -328,7 +328,6 @@ Partial Public Class ServicioTorvelix
                 For indice = 0 To Val(dtEquiposRetirados.Rows.Count) - 1
                     If dtEquiposRetirados.Rows(indice).Item("CODPRODUCTO") = TextBox17.Tag Then
                         dtEquiposRetirados.Rows(indice).Item("CANTIDAD") += CantidadEXTRA
-                        dtEquiposRetirados.Rows(indice).Item("Costo") *= dtEquiposRetirados.Rows(indice).Item("CANTIDAD")
                         hay = 1
                         Exit For
                     End If
