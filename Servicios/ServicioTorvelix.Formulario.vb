@@ -18,7 +18,7 @@ Partial Public Class ServicioTorvelix
 
     ''' <summary>
     ''' The colour names are kept in Color1 and Color2 so that _Closing can write them to
-    ''' ElriVo.xml, where Configuraciones reads them back with Color.FromName. Refresh repaints the
+    ''' ElriVo.xml, where Configuraciones reads them back with ColorDesdeNombre. Refresh repaints the
     ''' gradient at once.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TopLeftColor.ColorChanged, BottomRightColor.ColorChanged
@@ -41,7 +41,7 @@ Partial Public Class ServicioTorvelix
         Catch
         Finally
             If Not Pincel Is Nothing Then
-
+                Pincel.Dispose()
             End If
         End Try
     End Sub
@@ -91,14 +91,18 @@ Partial Public Class ServicioTorvelix
         For Each NODO In document("configuration")("Usuario")
             If NODO.Name = "add" Then
                 If NODO.Attributes.GetNamedItem("key").Value = Me.Name.ToString Then
-                    Me.WindowState = FormWindowState.Maximized
+                    If NODO.Attributes.GetNamedItem("value").Value = "1" Then
+                        Me.WindowState = FormWindowState.Maximized
+                    Else
+                        Me.WindowState = FormWindowState.Normal
+                    End If
                 End If
 
                 If NODO.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = Color.FromName(NODO.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(NODO.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If NODO.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = Color.FromName(NODO.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(NODO.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
 
