@@ -216,7 +216,7 @@ Partial Public Class ServicioTorvelix
     Private Sub TextBox10_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox10.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
-                TextBox2.Focus()
+                TextBox14.Focus()
                 e.Handled = True
             Case Keys.Down
                 Fecha1.Focus()
@@ -257,7 +257,7 @@ Partial Public Class ServicioTorvelix
     Private Sub TextBox14_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox14.KeyDown
         Select Case e.KeyCode
             Case Keys.Up
-                TextBox1.Focus()
+                TextBox2.Focus()
                 e.Handled = True
             Case Keys.Down
                 TextBox10.Focus()
@@ -350,6 +350,7 @@ Partial Public Class ServicioTorvelix
                     For i = 0 To dr_materiales.Rows.Count - 1
                         EliminarDetalleComprobante(CLng(dr_materiales.Rows(i)("codproducto")))
                     Next
+                    codcomprobante_aux = TextBox2.Tag
 
                 End If
             End If
@@ -400,7 +401,7 @@ Partial Public Class ServicioTorvelix
                 End If
 
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, "ADVERTENCIA!!", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End Try
         End If
     End Sub
