@@ -44,7 +44,7 @@ Partial Public Class ServicioTorvelix
                     Next
                 Else
                     For X = 0 To dtDetalle.Rows.Count - 1
-                        If CStr(dtDetalle.Rows(X).Item("CODIGOBARRA")).Trim = TextBox11.Text.Trim And linea <> X Then
+                        If CStr(dtDetalle.Rows(X).Item("CODIGOBARRA")).Trim = TextBox11.Text.Trim And linea <> X + 1 Then
                             Dim dt As DataTable = SelectDataTable(dr_materiales, "CODPRODUCTO = " & CStr(dtDetalle.Rows(X).Item("CodProducto")).Trim & " ", "")
                             If dt.Rows.Count > 0 Then
                                 Dim fila As DataRow()
@@ -62,7 +62,7 @@ Partial Public Class ServicioTorvelix
                         End If
                     Next
                     For X = 0 To dtDetalle.Rows.Count - 1
-                        If CStr(dtDetalle.Rows(X).Item("CODIGOBARRA")).Trim = TextBox11.Text.Trim Then
+                        If CStr(dtDetalle.Rows(X).Item("CODIGOBARRA")).Trim = TextBox11.Text.Trim And linea <> X + 1 Then
                             Dim dt As DataTable = SelectDataTable(dr_materiales, "CODPRODUCTO = " & CStr(dtDetalle.Rows(X).Item("CodProducto")).Trim & " ", "")
                             If dt.Rows.Count > 0 Then
                                 Dim fila As DataRow()
@@ -178,7 +178,7 @@ Partial Public Class ServicioTorvelix
                 LimpiarDatabinds()
                 TextBox9.DataBindings.Add(New Binding("Tag", dtDatos, "CODMONEDA"))
                 TxtMoneda6.DataBindings.Add(New Binding("Text", dtDatos, "ULTIMOCOSTO"))
-                TxtMoneda6.Tag = funcion.Validar_Tabla("CODMONEDA", "PRODUCTOS", "CODPRODUCTO", TextBox6.Tag, EmpCodigo)
+                TxtMoneda6.Tag = funcion.Validar_Tabla("CODMONEDA", "PRODUCTOS", "CODPRODUCTO", TextBox12.Tag, EmpCodigo)
                 DecimalMonedaProducto()
 
                 TxtMoneda6.TextoSQL(TxtMoneda6.Text)
