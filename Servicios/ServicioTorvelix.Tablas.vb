@@ -135,6 +135,7 @@ Partial Public Class ServicioTorvelix
                 DgMaterial.DataSource = dtMaterial
                 Dim pos As Integer = dtMaterial.Rows.Count - 1
                 Dim cGrid2 As New DataGridCell(pos, 0)
+                DgMaterial.CurrentCell = cGrid2
 
             Else
                 DgMaterial.TableStyles.Clear()
