@@ -46,7 +46,7 @@ Public Class ServiciosFENNOBEX
 
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         ' Color.Name gives the known-colour name, which Configuraciones turns back into a colour
-        ' with Color.FromName. Color1 and Color2 are set only here, so they hold values only after
+        ' with ColorDesdeNombre. Color1 and Color2 are set only here, so they hold values only after
         ' a picker has changed.
         Color1 = TopLeftColor.Color.Name.ToString()
         Color2 = BottomRightColor.Color.Name.ToString()
@@ -67,6 +67,7 @@ Public Class ServiciosFENNOBEX
         Catch
         Finally
             If Not brush Is Nothing Then
+                brush.Dispose()
             End If
         End Try
     End Sub
@@ -102,10 +103,10 @@ Public Class ServiciosFENNOBEX
                     End If
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString())
+                    BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString())
                 End If
             End If
         Next
@@ -382,6 +383,7 @@ Public Class ServiciosFENNOBEX
             dgDetalle.TableStyles.Clear()
             dgDetalle.DataSource = Nothing
         End If
+        objPlanillaFennobex.Dispose()
         ' Focus goes to the start date, one of the two dates Grabar requires.
         Fecha3.Focus()
     End Sub
@@ -433,6 +435,7 @@ Public Class ServiciosFENNOBEX
         DeshabilitarBotones()
         Limpiar()
         LinkLabel1.Enabled = True
+        cmdGrabar.Text = "&Grabar"
         Fecha2.Text = Now.ToShortDateString
     End Sub
 
@@ -515,6 +518,7 @@ Public Class ServiciosFENNOBEX
         ' matches, the loop leaves i = Count + 1. With 5 rows, Position is asked for 5 and lands
         ' on 4, the last record.
         BindingContext(dtCodigo).Position = i - 1
+        AsignarDataBinds()
 
     End Sub
 
@@ -1177,14 +1181,14 @@ Public Class ServiciosFENNOBEX
 
     Private Sub dgDetalle_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgDetalle.MouseUp
         ' Grabar and Cancelar test this caption as their only mode flag. "&Grabar" inserts a new
-        ' sheet; "&Grabar Mod." marks a line picked from the grid. The caption is set before the
-        ' Try, so the mode changes even when the click hits no row.
-        cmdGrabar.Text = "&Grabar Mod."
+        ' sheet; "&Grabar Mod." marks a line picked from the grid while browsing. The caption is
+        ' set before the Try, so the mode changes even when the click hits no row.
+        If Not cmdGrabar.Enabled Then cmdGrabar.Text = "&Grabar Mod."
         Try
             Dim dg As DataGrid = sender
             Dim hti As DataGrid.HitTestInfo = dg.HitTest(e.X, e.Y)
 
-            linea = dgDetalle(dgDetalle.CurrentCell)
+            linea = dgDetalle(dgDetalle.CurrentCell.RowNumber, 0)
             ' Column 0 holds Lin, which starts at 1. Clicking the third grid row gives linea = 3,
             ' and CargarLinea then reads Rows(2). A click outside any row gives hti.Row = -1, the
             ' indexer throws, and the empty Catch leaves the form as it was.
@@ -1245,7 +1249,8 @@ Public Class ServiciosFENNOBEX
     Private Sub CargarLinea()
         ' linea is the 1-based Lin value, so Lin 1 reads Rows(0). Each value is converted to
         ' String for a Text property, and converting DBNull throws InvalidCastException. Every
-        ' field read here must therefore hold a value.
+        ' field read here, except the two dates, which are skipped when empty, must therefore hold
+        ' a value.
         TextBox2.Tag = dtDetalle.Rows(linea - 1).Item("CODSERVICIOFENNOBEX")
         TextBox2.Text = dtDetalle.Rows(linea - 1).Item("NUMSERVICIO")
         TextBox7.Text = dtDetalle.Rows(linea - 1).Item("TipoSolicitud")
@@ -1257,8 +1262,8 @@ Public Class ServiciosFENNOBEX
         TxtMoneda1.TextoSQL(dtDetalle.Rows(linea - 1).Item("COSTOFIJO"))
         TextBox3.Text = dtDetalle.Rows(linea - 1).Item("CONFORMIDAD")
         Fecha1.Text = dtDetalle.Rows(linea - 1).Item("FECHAGESTION")
-        Fecha3.Text = dtDetalle.Rows(linea - 1).Item("FECHAINICIO")
-        Fecha2.Text = dtDetalle.Rows(linea - 1).Item("FECHACIERRE")
+        If Not IsDBNull(dtDetalle.Rows(linea - 1).Item("FECHAINICIO")) Then Fecha3.Text = dtDetalle.Rows(linea - 1).Item("FECHAINICIO")
+        If Not IsDBNull(dtDetalle.Rows(linea - 1).Item("FECHACIERRE")) Then Fecha2.Text = dtDetalle.Rows(linea - 1).Item("FECHACIERRE")
 
     End Sub
 
