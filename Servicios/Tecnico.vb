@@ -104,10 +104,10 @@ Public Class Tecnico
                 End If
 
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next
@@ -393,10 +393,11 @@ Public Class Tecnico
         cmdNuevo.Focus()
         CargarDatos = True
 
-        ' In modify mode only the caption is restored, and the fields keep what was typed until
-        ' the next navigation reloads them. In new mode the form is cleared and the list reloaded.
+        ' In modify mode the caption is restored and the record is read again, so what was typed
+        ' is dropped. In new mode the form is cleared and the list reloaded.
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(Val(TextBox1.Tag))
         Else
             Limpiar()
             VerificarDatos()
@@ -449,7 +450,7 @@ Public Class Tecnico
     End Sub
 
     Private Sub Buscar()
-        MdBuscador.Buscar_Tabla("OTTECNICO", "DESTECNICO", "CODTECNICO", "NUMTECNICO", "Buscar Técnico - Recepción", "", "", "", "CASE RECEPCION WHEN 0 THEN 'Si' ELSE 'No' END", "Recepción")
+        MdBuscador.Buscar_Tabla("OTTECNICO", "DESTECNICO", "CODTECNICO", "NUMTECNICO", "Buscar Técnico - Recepción", "", "", "", "CASE RECEPCION WHEN 1 THEN 'Si' ELSE 'No' END", "Recepción")
         ' A key of 0 means the search closed without a choice, and the screen is left unchanged.
         If Campo_clave_tablas <> 0 Then
             TextBox1.Tag = Campo_clave_tablas
