@@ -25,7 +25,7 @@ Public Class TipoReclamo
     '--------------capturar color---------------
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh()
-        ' Colours are stored by name so Configuraciones can read them back with Color.FromName.
+        ' Colours are stored by name (ARGB hex for custom colours) so Configuraciones can read them back.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -77,8 +77,8 @@ Public Class TipoReclamo
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color1") Then Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
-                If nodo.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color2") Then Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color1") Then Me.TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color2") Then Me.BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next nodo
     End Sub
@@ -360,6 +360,7 @@ Public Class TipoReclamo
 
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(Val(TextBox1.Tag))
         Else
             Limpiar()
             VerificarDatos()
@@ -425,7 +426,7 @@ Public Class TipoReclamo
                 Exit For
             End If
         Next
-        Me.BindingContext(dtCodigo).Position = x - 1
+        If Campo_clave_tablas <> 0 Then Me.BindingContext(dtCodigo).Position = x - 1
 
     End Sub
 
@@ -556,7 +557,7 @@ Public Class TipoReclamo
             Select Case InputBox("Ingrese el orden del reporte" + vbCrLf + _
                 "1 Orden Alfabético" + vbCrLf + _
                 "2 Orden Numerico", "")
-                Case 2
+                Case "2"
                     tipo = 1
                 Case Else
                     tipo = 0
