@@ -44,9 +44,9 @@ Public Class OrdenTrabajo
         Try
             sql = ""
             sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMEROCOMPROBANTE INTEGER, @NUMORDEN INTEGER, @CODIGO AS NUMERIC(18) " &
-                  "SET @CODIGO = (SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA) " &
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODOT), 0) + 1 FROM OTCABECERA WITH (UPDLOCK, HOLDLOCK)) " &
                   "SET  @CONDICION = 10 " &
-                  "SET @NUMORDEN = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codEmpresa & " AND D.CODSUCURSAL = " & codSucursal & " AND D.IP = @IP AND D.CODCOMPROBANTE = " & codComprobante & ") " &
+                  "SET @NUMORDEN = ISNULL((SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codEmpresa & " AND D.CODSUCURSAL = " & codSucursal & " AND D.IP = @IP AND D.CODCOMPROBANTE = " & codComprobante & "), 1) " &
                   "WHILE @CONDICION = 10 " &
                   "	BEGIN " &
                   "		SELECT @EXISTE=ISNULL(MAX(CODOT),0) FROM OTCABECERA        WHERE NUMOT = @NUMORDEN AND CODCOMPROBANTE = " & codComprobante & " " &
@@ -142,7 +142,9 @@ Public Class OrdenTrabajo
                 AgregarParametro("@DESCRIPCION" & i, detalle.Rows(i)("DESCRIPCION"))
             Next
             cmd.CommandText = sql
-            cmd.ExecuteNonQuery()
+            If sql <> "" Then
+                cmd.ExecuteNonQuery()
+            End If
             cmd.Parameters.Clear()
 
             objAuditoria.InsertarMovimiento("Orden de Trabajo", objFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", CStr(codSucursal), codEmpresa), objFuncion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", CStr(codComprobante), codEmpresa) & " Cliente = " & objFuncion.Descripcion_Tabla("RTRIM(NOMBRE)+' '+RTRIM(APELLIDO)", "CLIENTES", "CODCLIENTE", CStr(codCliente), codEmpresa) & " Recibido por = " & objFuncion.Descripcion_Tabla("DESTECNICO", "OTTECNICO", "CODTECNICO", CStr(codTecnico), codEmpresa), num, "", "", "", fechaMovimiento, fechaProceso, "", "", CStr(detalle.Rows.Count), 0, 1, 0, codUsuario, codEmpresa, cmd)
@@ -227,7 +229,9 @@ Public Class OrdenTrabajo
                 AgregarParametro("@MONEDA" & i, detalle.Rows(i)("CODMONEDA"))
             Next
             cmd.CommandText = sql
-            cmd.ExecuteNonQuery()
+            If sql <> "" Then
+                cmd.ExecuteNonQuery()
+            End If
             cmd.Parameters.Clear()
 
             sql = ""
@@ -292,7 +296,9 @@ Public Class OrdenTrabajo
                 AgregarParametro("@FECHA" & i, detalle.Rows(i)("FECHA"))
             Next
             cmd.CommandText = sql
-            cmd.ExecuteNonQuery()
+            If sql <> "" Then
+                cmd.ExecuteNonQuery()
+            End If
             cmd.Parameters.Clear()
 
             objAuditoria.InsertarMovimiento("Mano de Obra por Técnico", objFuncion.Descripcion_Tabla("DESSUCURSAL", "SUCURSAL", "CODSUCURSAL", CStr(codSucursal), codEmpresa), objFuncion.Descripcion_Tabla("DESCOMPROBANTE", "TIPOCOMPROBANTE", "CODCOMPROBANTE", CStr(codComprobante), codEmpresa) & " Técnico = " & objFuncion.Descripcion_Tabla("DESTECNICO", "OTTECNICO", "CODTECNICO", CStr(codTecnico), codEmpresa), num, "", "", "", fechaMovimiento, fechaProceso, "", "", CStr(detalle.Rows.Count), 1, 0, 0, codUsuario, codEmpresa, cmd)
@@ -385,6 +391,7 @@ Public Class OrdenTrabajo
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -568,6 +575,7 @@ Public Class OrdenTrabajo
             End Try
             Return False
         Finally
+            cmd.Parameters.Clear()
             ser.Cerrar(sqlc)
         End Try
     End Function
@@ -643,6 +651,7 @@ Public Class OrdenTrabajo
             End Try
             Return False
         Finally
+            cmd.Parameters.Clear()
             ser.Cerrar(sqlc)
         End Try
     End Function
@@ -691,13 +700,14 @@ Public Class OrdenTrabajo
         ser.Abrir(sqlc)
         sql = ""
         sql = "SELECT ISNULL(PRE.PRECIOVENTA,0) AS PRECIO FROM PRECIO PRE INNER JOIN TIPOCLIENTE TCLI ON PRE.CODTIPOCLIENTE = TCLI.CODTIPOCLIENTE " & _
-              " WHERE PRE.CODPRODUCTO = " & codproducto & " "
+              " WHERE PRE.CODPRODUCTO = " & codproducto & " AND PRE.CODTIPOCLIENTE = " & tipocliente & " "
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql
             dr = cmd.ExecuteReader
         Catch ex As Exception
             MsgBox(ex.ToString)
+            dr = Nothing
         Finally
 
         End Try
