@@ -75,7 +75,7 @@ namespace SentServicioFennobex
                 // MAX is an aggregate, so the query always returns one row. ISNULL turns an empty
                 // table into 0, which makes the first sheet number 1 after the +1 below. Every row
                 // inserted by this call shares this one sheet number.
-                sql = "SELECT ISNULL(MAX(CODPLANILLAFENNOBEX),0) AS maximo FROM SERVICIOFENNOBEX";
+                sql = "SELECT ISNULL(MAX(CODPLANILLAFENNOBEX),0) AS maximo FROM SERVICIOFENNOBEX WITH (UPDLOCK, HOLDLOCK)";
                 cmd.CommandText = sql;
                 dr = cmd.ExecuteReader();
                 if (dr.HasRows)
@@ -139,7 +139,7 @@ namespace SentServicioFennobex
                         // @FENNOBEX is recomputed for each row inside the batch. Each insert then
                         // takes the previous maximum plus one: with a maximum of 41, the first row
                         // gets 42 and the next gets 43.
-                        sql = sql + "SET  @FENNOBEX = (SELECT ISNULL(MAX(CODSERVICIOFENNOBEX), 0) + 1 FROM SERVICIOFENNOBEX)";
+                        sql = sql + "SET  @FENNOBEX = (SELECT ISNULL(MAX(CODSERVICIOFENNOBEX), 0) + 1 FROM SERVICIOFENNOBEX WITH (UPDLOCK, HOLDLOCK))";
                         sql = sql + "  BEGIN";
                         // In T-SQL an IF without BEGIN controls only the next statement, here the
                         // SELECT. When CodServicioTorvelix is not 0, @EXISTE stays NULL, and NULL =
@@ -361,6 +361,7 @@ namespace SentServicioFennobex
             {
                 ProjectData.SetProjectError(ex);
                 Exception Ex = ex;
+                Interaction.MsgBox(Ex.ToString(), MsgBoxStyle.OkOnly, null);
                 ProjectData.ClearProjectError();
             }
             finally

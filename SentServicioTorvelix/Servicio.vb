@@ -86,6 +86,7 @@ Public Class Servicio
             ' rows, just as a company with no services does.
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
@@ -500,10 +501,10 @@ sql = " DECLARE @EMPRE NUMERIC(9), @SUCU NUMERIC(9), @MONEDAVENTA NUMERIC(9) " &
         Try
             sql = ""
             sql = "DECLARE @EXISTE INTEGER, @CONDICION INTEGER, @NUMERO AS NUMERIC(18), @CODIGO AS NUMERIC(18) " & vbCrLf & _
-                  "SET @CODIGO = (SELECT ISNULL(MAX(CODSERVICIO), 0) + 1 FROM SERVICIOANTELL) " & vbCrLf
+                  "SET @CODIGO = (SELECT ISNULL(MAX(CODSERVICIO), 0) + 1 FROM SERVICIOANTELL WITH (UPDLOCK, HOLDLOCK)) " & vbCrLf
             If Val(numServicio) = 0 Then
                 sql = sql & "SET @CONDICION = 10 " & vbCrLf & _
-                  "SET @NUMERO = (SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codEmpresa & " AND D.CODSUCURSAL = " & codSucursal & " AND D.IP = @IP AND D.CODCOMPROBANTE = " & codComprobante & ") " & vbCrLf & _
+                  "SET @NUMERO = ISNULL((SELECT ISNULL(D.ULTIMO+1,1) AS ULTIMO FROM DETPC D WHERE D.CODEMPRESA = " & codEmpresa & " AND D.CODSUCURSAL = " & codSucursal & " AND D.IP = @IP AND D.CODCOMPROBANTE = " & codComprobante & "), 1) " & vbCrLf & _
                   "WHILE @CONDICION = 10 " & vbCrLf & _
                   "	BEGIN " & vbCrLf & _
                   "		SELECT @EXISTE=ISNULL(MAX(CODSERVICIO),0) FROM SERVICIOANTELL WHERE NUMSERVICIO = @NUMERO AND CODEMPRESA = " & codEmpresa & " " & vbCrLf & _
@@ -715,7 +716,7 @@ sql = " DECLARE @EMPRE NUMERIC(9), @SUCU NUMERIC(9), @MONEDAVENTA NUMERIC(9) " &
                 sql = sql & "SET @EQUIPO = (SELECT ISNULL(MAX(CODEQUIPO), 0) FROM EQUIPOSSTOCK WHERE ESN = @XESN" & i & " AND CODPRODUCTO = @XPRODUCTO" & i & ") " & vbCrLf & _
                             "IF @EQUIPO = 0 " & vbCrLf & _
                             "	BEGIN " & vbCrLf & _
-                            "		SET @EQUIPO = (SELECT ISNULL(MAX(CODEQUIPO), 0) + 1 FROM EQUIPOSSTOCK) " & vbCrLf & _
+                            "		SET @EQUIPO = (SELECT ISNULL(MAX(CODEQUIPO), 0) + 1 FROM EQUIPOSSTOCK WITH (UPDLOCK, HOLDLOCK)) " & vbCrLf & _
                             "		INSERT INTO EQUIPOSSTOCK(CODEQUIPO, ESN, CODSUCURSAL, CODPRODUCTO, ESTADO) VALUES(@EQUIPO, @XESN" & i & ", " & codTecnicoDeposito & ", @XPRODUCTO" & i & ", 0) " & vbCrLf & _
                             "	END " & vbCrLf & _
                             "ELSE " & vbCrLf & _
@@ -805,7 +806,7 @@ sql = " DECLARE @EMPRE NUMERIC(9), @SUCU NUMERIC(9), @MONEDAVENTA NUMERIC(9) " &
                 cabecera = dtCabecera.Rows(i)
                 sql = ""
                 sql = "DECLARE @CODIGO AS NUMERIC(18) " & vbCrLf & _
-                      "SET @CODIGO = (SELECT ISNULL(MAX(CODSERVICIO), 0) + 1 FROM SERVICIOANTELL) " & vbCrLf & _
+                      "SET @CODIGO = (SELECT ISNULL(MAX(CODSERVICIO), 0) + 1 FROM SERVICIOANTELL WITH (UPDLOCK, HOLDLOCK)) " & vbCrLf & _
                       "INSERT INTO SERVICIOANTELL(CODSERVICIO, CODEMPRESA, CODSUCURSAL, CODCOMPROBANTE, NUMSERVICIO, CODTECNICO, CODORDENTRABAJO, CODMONEDA, COTIZACION1, COTIZACION2, VIATICO, OBSERVACION, NOMBRECONFORMIDADCLIE, CERTIFICADOR, EMPRESAINSTALADORA, FECHASERVICIO, FECHACONFORMIDAD, NROCUENTA, CODUSUARIO, FECGRA) " & _
                       "VALUES(@CODIGO, " & codEmpresa & ", @SUCURSAL, " & codComprobante & ", @NUMSERVICIO, @TECNICO, @ORDENTRABAJO, " & Val(codMoneda & "") & ", @COTIZACION1, @COTIZACION2, 0, '', @CONFORME, @CERTIFICADOR, @INSTALADORA, @FECHASERVICIO, @FECHACONFORMIDAD, @NROCUENTA, " & codUsuario & ", GETDATE()) " & vbCrLf & _
                       "SELECT @CODIGO AS CODIGO"

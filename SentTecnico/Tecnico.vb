@@ -39,7 +39,7 @@ Public Class Tecnico
             ' The new key is one more than the highest key across all companies, computed in the
             ' same batch and transaction as the insert.
             sql = "DECLARE @CODIGO AS NUMERIC(18) " & _
-                                  "SET @CODIGO = (SELECT ISNULL(MAX(CODTECNICO), 0) + 1 FROM OTTECNICO) " & _
+                                  "SET @CODIGO = (SELECT ISNULL(MAX(CODTECNICO), 0) + 1 FROM OTTECNICO WITH (UPDLOCK, HOLDLOCK)) " & _
                                   "INSERT INTO OTTECNICO(CODTECNICO, NUMTECNICO, DESTECNICO, RECEPCION, CODSUCURSALPERTENECE, CODZONA, CODUSUARIO, CODEMPRESA, FECGRA) " & _
                                   "VALUES(@CODIGO, @NUMTECNICO, @DESTECNICO, @RECEPCION, @CODSUCURSALPERTENECE, @CODZONA, @CODUSUARIO, @CODEMPRESA, GETDATE() )"
             cmd.CommandText = sql
@@ -180,6 +180,7 @@ Public Class Tecnico
             da = New SqlDataAdapter(cmd)
             da.Fill(dtCodigo)
         Catch ex As Exception
+            MsgBox(ex.ToString)
 
         Finally
             ser.Cerrar(sqlc)
@@ -214,6 +215,7 @@ Public Class Tecnico
             da = New SqlDataAdapter(cmd)
             da.Fill(dtDescripcion)
         Catch ex As Exception
+            MsgBox(ex.ToString)
 
         Finally
             ser.Cerrar(sqlc)
