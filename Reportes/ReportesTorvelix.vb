@@ -326,7 +326,7 @@ Public Class ReportesTorvelix
         Dim ds As New DataSet("infTecnico")
         Encabezado(ds, "TIPO", tipo)
         sql = "SELECT RTRIM(T.NUMTECNICO) AS NUMTECNICO, RTRIM(T.DESTECNICO) AS DESTECNICO, " & _
-              " CASE T.RECEPCION WHEN 0 THEN 'Si' ELSE 'No' END AS RECEPCION, " & _
+              " CASE T.RECEPCION WHEN 1 THEN 'Si' ELSE 'No' END AS RECEPCION, " & _
               " RTRIM(S.DESSUCURSAL) AS DESSUCURSAL, RTRIM(Z.DESZONA) AS DESZONA " & _
               " FROM OTTECNICO T LEFT OUTER JOIN SUCURSAL S ON T.CODSUCURSALPERTENECE = S.CODSUCURSAL " & _
               " LEFT OUTER JOIN ZONA Z ON T.CODZONA = Z.CODZONA"
