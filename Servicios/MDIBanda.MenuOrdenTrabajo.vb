@@ -118,13 +118,13 @@ Partial Public Class MDIBanda
             MsgBox("Acceso Denegado", MsgBoxStyle.Critical, "Control de Acceso")
             Exit Sub
         End If
-        frm.ShowDialog()
-
         Call sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", _
         "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo)
         If frm.cmdMostrar.Enabled = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
         End If
+        frm.ShowDialog()
+        frm.Dispose()
     End Sub
     Private Sub MenuItem28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem28.Click
         Try
@@ -264,6 +264,7 @@ Partial Public Class MDIBanda
         End If
 
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
     Private Sub MenuItem41_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem41.Click
@@ -353,6 +354,7 @@ Partial Public Class MDIBanda
         End If
 
         frm.ShowDialog()
+        frm.Dispose()
 
     End Sub
     Private Sub MenuItem26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem26.Click
@@ -382,13 +384,13 @@ Partial Public Class MDIBanda
             Exit Sub
         End If
 
-        frm.ShowDialog()
-
         Call sentFuncion.Otorgarpermisos_reportes(ModuloCodigo, NumSistemas, UsuCodigo, "MODULOS", _
         "USUARIO", "SISTEMAS", "MODULOUSUARIO", frm.cmdMostrar, EmpCodigo)
         If frm.cmdMostrar.Enabled = False Then
             MsgBox("Usuario no tiene Permiso", MsgBoxStyle.Information, "Error")
         End If
+        frm.ShowDialog()
+        frm.Dispose()
     End Sub
     Private Sub MenuItem50_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim frm As New ConsultaESN
