@@ -596,7 +596,6 @@ Partial Public Class ServicioTorvelix
                     If dtDetalle.Rows(j).Item("CODPRODUCTO") = TextBox11.Tag Then
                         ' For example, a line with 1 unit and CantidadEXTRA of 1 ends with 2.
                         dtDetalle.Rows(j)("CANTIDAD") = dtDetalle.Rows(j)("CANTIDAD") + CantidadEXTRA
-                        dtDetalle.Rows(j)("Costo") = dtDetalle.Rows(j)("Costo") * dtDetalle.Rows(j)("CANTIDAD")
                         ExisteLinea = 1
                         Exit For
 

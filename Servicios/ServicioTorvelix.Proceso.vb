@@ -384,7 +384,7 @@ Partial Public Class ServicioTorvelix
                 Exit For
             End If
         Next
-        Me.BindingContext(dtCodigo).Position = a - 1
+        If Campo_clave_tablas <> 0 Then Me.BindingContext(dtCodigo).Position = a - 1
     End Sub
 
 #End Region
