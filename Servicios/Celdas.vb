@@ -24,7 +24,7 @@ Public Class Celdas
     '--------------capturar color---------------
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Refresh()
-        ' Colours are stored by name so Configuraciones can read them back with Color.FromName.
+        ' Colours are stored by name so Configuraciones can read them back with ColorDesdeNombre.
         Me.Color1 = TopLeftColor.Color.Name.ToString
         Me.Color2 = BottomRightColor.Color.Name.ToString
     End Sub
@@ -76,8 +76,8 @@ Public Class Celdas
                         Me.WindowState = FormWindowState.Normal
                     End If
                 End If
-                If nodo.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color1") Then Me.TopLeftColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
-                If nodo.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color2") Then Me.BottomRightColor.Color = Color.FromName(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color1") Then Me.TopLeftColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
+                If nodo.Attributes.GetNamedItem("key").Value = (Me.Name.ToString + "Color2") Then Me.BottomRightColor.Color = ColorDesdeNombre(nodo.Attributes.GetNamedItem("value").Value.ToString)
             End If
         Next nodo
     End Sub
@@ -352,6 +352,7 @@ Public Class Celdas
 
         If cmdGrabar.Text = "&Grabar Mod." Then
             cmdGrabar.Text = "&Grabar"
+            AsignarDataBindsBuscar(Val(TextBox1.Tag))
         Else
             Limpiar()
             VerificarDatos()
@@ -417,7 +418,7 @@ Public Class Celdas
                 Exit For
             End If
         Next
-        Me.BindingContext(dtCodigo).Position = x - 1
+        If Campo_clave_tablas <> 0 Then Me.BindingContext(dtCodigo).Position = x - 1
 
     End Sub
 
