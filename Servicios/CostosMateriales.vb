@@ -19,7 +19,7 @@ Public Class CostosMateriales
 
     ''' <summary>
     ''' The colour is stored by Color.Name so that Configuraciones can rebuild it with
-    ''' Color.FromName. Refresh repaints the gradient straight away.
+    ''' ColorDesdeNombre. Refresh repaints the gradient straight away.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _
         BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
@@ -89,10 +89,10 @@ Public Class CostosMateriales
                     End If
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If xmlNode.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(xmlNode.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

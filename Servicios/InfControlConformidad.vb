@@ -12,7 +12,7 @@ Public Class InfControlConformidad
 
     ''' <summary>
     ''' Color1 and Color2 are filled only here, and _Closing writes them back. The stored Name is
-    ''' what Configuraciones later hands to Color.FromName.
+    ''' what Configuraciones later hands to ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BottomRightColor.ColorChanged, TopLeftColor.ColorChanged
         Me.Refresh()
@@ -77,11 +77,11 @@ Public Class InfControlConformidad
                 End If
 
                 If m_Configuraciones.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(m_Configuraciones.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(m_Configuraciones.Attributes.GetNamedItem("value").Value.ToString)
                 End If
 
                 If m_Configuraciones.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(m_Configuraciones.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(m_Configuraciones.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -4,7 +4,7 @@ Public Class InfServicioCostoFennobexEnTorvelix
     Private Color2 As String
     ''' <summary>
     ''' The colour names are kept so _Closing can store them and Configuraciones can rebuild them
-    ''' with Color.FromName.
+    ''' with ColorDesdeNombre.
     ''' </summary>
     Private Sub ColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles BottomRightColor.ColorChanged, _
       TopLeftColor.ColorChanged
@@ -65,10 +65,10 @@ Public Class InfServicioCostoFennobexEnTorvelix
                     End If
                 End If
                 If hijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    TopLeftColor.Color = System.Drawing.Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If hijo.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    BottomRightColor.Color = System.Drawing.Color.FromName(hijo.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(hijo.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

@@ -71,10 +71,10 @@ Public Class PlanillaServicioFennobex
                     End If
                 End If
                 If nodeList.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color1" Then
-                    Me.TopLeftColor.Color = System.Drawing.Color.FromName(nodeList.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.TopLeftColor.Color = ColorDesdeNombre(nodeList.Attributes.GetNamedItem("value").Value.ToString)
                 End If
                 If nodeList.Attributes.GetNamedItem("key").Value = Me.Name.ToString + "Color2" Then
-                    Me.BottomRightColor.Color = System.Drawing.Color.FromName(nodeList.Attributes.GetNamedItem("value").Value.ToString)
+                    Me.BottomRightColor.Color = ColorDesdeNombre(nodeList.Attributes.GetNamedItem("value").Value.ToString)
                 End If
             End If
         Next

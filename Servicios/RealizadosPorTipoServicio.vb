@@ -19,7 +19,7 @@ Public Class RealizadosPorTipoServicio
         Me.Refresh()
 
         ' _Closing saves these names, and Configuraciones turns them back into colours with
-        ' Color.FromName. They change only when a picker raises ColorChanged.
+        ' ColorDesdeNombre. They change only when a picker raises ColorChanged.
         Color1 = TopLeftColor.Color.Name.ToString
         Color2 = BottomRightColor.Color.Name.ToString
 
@@ -76,11 +76,11 @@ Public Class RealizadosPorTipoServicio
                     End If
                 End If
                 If nodoCfg.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color1" Then
-                    TopLeftColor.Color = Color.FromName(nodoCfg.Attributes.GetNamedItem("value").Value.ToString)
+                    TopLeftColor.Color = ColorDesdeNombre(nodoCfg.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
                 If nodoCfg.Attributes.GetNamedItem("key").Value = Me.Name.ToString & "Color2" Then
-                    BottomRightColor.Color = Color.FromName(nodoCfg.Attributes.GetNamedItem("value").Value.ToString)
+                    BottomRightColor.Color = ColorDesdeNombre(nodoCfg.Attributes.GetNamedItem("value").Value.ToString)
 
                 End If
             End If
