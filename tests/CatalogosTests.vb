@@ -224,7 +224,7 @@ Public Class CatalogosTests
 
     ''' <summary>
     ''' Opened from its menu, the form takes its window state and colours from ElriVo.xml; Esc closes
-    ''' it and the state and colours it had are written back.
+    ''' it and the state and colours it had, a colour with no name too, are written back.
     ''' </summary>
     <Theory>
     <InlineData("TipoReclamo")> <InlineData("PlanCliente")> <InlineData("Celdas")> <InlineData("Tecnico")>
@@ -241,13 +241,14 @@ Public Class CatalogosTests
                 Assert.Equal("Normal Moccasin LightCoral", form.WindowState.ToString & " " & colores(0).Color.Name & " " & colores(1).Color.Name)
                 form.WindowState = FormWindowState.Maximized
                 colores(0).Color = Color.White
+                colores(1).Color = Color.FromArgb(255, 128, 64, 192)
                 Pantallas.Llamar(form, "OnKeyPress", New KeyPressEventArgs(ChrW(27)))
                 Assert.Empty(mdi.MdiChildren)
 
                 Opcion(mdi, formulario).PerformClick()
                 form = mdi.MdiChildren.Single
                 colores = {Ctl(form, "TopLeftColor"), Ctl(form, "BottomRightColor")}
-                Assert.Equal("Maximized White LightCoral", form.WindowState.ToString & " " & colores(0).Color.Name & " " & colores(1).Color.Name)
+                Assert.Equal("Maximized White FF8040C0", form.WindowState.ToString & " " & colores(0).Color.Name & " " & Hex(colores(1).Color.ToArgb))
             End Using
         Finally
             IO.File.WriteAllText(archivo, original)

@@ -137,21 +137,24 @@ Public Class DatosTests
 
     ''' <summary>
     ''' Work orders imported from a sheet (the columns PlanillaOrdenTrabajo builds): a new number is
-    ''' inserted with its service type looked up by name; the same number again updates that order.
+    ''' inserted with its service type looked up by name (code 1 too); the same number again updates
+    ''' that order.
     ''' </summary>
     <Fact>
     Public Sub Orden_GrabaLasOrdenesDeLaPlanillaYLasLee()
+        Insertar("TIPOSERVICIO", "CODTIPOSERV,NUMTIPOSERV,DESTIPOSERV,CODEMPRESA", 1, "DTS1", "Reparacion Datos", EMPRESA)
         Dim planilla As New DataTable("dtFennobex")
         planilla.Columns.Add("Lin", GetType(Int64))
         For Each columna As String In New String() {"CodOrdenTrabajo", "NumOrdenTrabajo", "FechaReclamo", "Observacion", "TIPOSERVICIO", "Telefono", "Ciudad", "Celda", "Direccion", "NroCuenta", "NOMBRECLIENTE", "PLANCLIENTE", "Segmento"}
             planilla.Columns.Add(columna, GetType(String))
         Next
         planilla.Rows.Add(1, "", "DT-OT-1", "15/03/2031", "Sin senal", "Instalacion Datos", "021 555", "Asuncion", "Celda 4", "Calle 1", "CTA-9", "Ana Datos", "Plan 10", "Hogar")
-        planilla.Rows.Add(2, "", "DT-OT-2", "16/03/2031", "Lento", "Instalacion Datos", "021 556", "Luque", "Celda 5", "Calle 2", "CTA-8", "Luis Datos", "Plan 20", "Empresa")
+        planilla.Rows.Add(2, "", "DT-OT-2", "16/03/2031", "Lento", "Reparacion Datos", "021 556", "Luque", "Celda 5", "Calle 2", "CTA-8", "Luis Datos", "Plan 20", "Empresa")
 
         Dim sent As New SentOTFennobex.Orden
         Assert.True(sent.Insertar(1, EMPRESA, 441901, " ", planilla, 441901, "441901", "0", "0", "0", "0", "0", Now))
         Assert.Equal(2, sent.DsRecorrerCodigo(EMPRESA).Rows.Count)
+        Assert.Equal(1, CInt(Valor("SELECT CODTIPOSERV FROM ORDENTRABAJO WHERE NUMORDENTRABAJO = 'DT-OT-2'")))
         Dim codigo As Long = Valor("SELECT CODORDENTRABAJO FROM ORDENTRABAJO WHERE NUMORDENTRABAJO = 'DT-OT-1'")
         Dim fila As DataRow = sent.DsRecorrerDescripcion(codigo).Rows(0)
         Assert.Equal("DT1|DTC|441901|DTS|Tecnico Datos|Ana Datos|Sin senal|15/03/2031|15/03/2031|0", String.Join("|", fila("NUMSUCURSAL"), fila("NUMTIPOCOMPRO"), fila("CODTIPOSERV"), fila("NUMTIPOSERV"), fila("DESTECNICO"), fila("NOMBRECLIENTE"), fila("OBSERVACION"), fila("FECHARECLAMO"), fila("FECHACONTACTO"), fila("ESTADO")))

@@ -44,7 +44,8 @@ Public Class InformesTests
         End Sub
     End Class
 
-    ''' <summary>The pending orders of both branches by claim date, with their detail lines.</summary>
+    ''' <summary>The pending orders of both branches by claim date, with their detail lines;
+    ''' then all the orders of a technician range.</summary>
     <Fact>
     Public Sub RangoOrdenTrabajoFecha_PendientesPorFechaDeReclamo()
         Using p As New Pantallas
@@ -56,6 +57,9 @@ Public Class InformesTests
             Dim ds As DataSet = Mostrar(form.cmdMostrar)
             Assert.Equal("8801", Lista(ds.Tables("Ordenes"), "NUMORDENTRABAJO"))
             Assert.Equal("Sin senal Inf", Lista(ds.Tables("Detalle"), "DESORDENDETALLE"))
+            Criterios(form.TextBox9, "INT2", form.TextBox10, "INT2")
+            form.FlatRadioButton5.Checked = True
+            Assert.Equal("8802", Lista(Mostrar(form.cmdMostrar).Tables("Ordenes"), "NUMORDENTRABAJO"))
         End Using
     End Sub
 

@@ -19,8 +19,9 @@ Public Class PlanillasTests
 
     ''' <summary>
     ''' The rows of the sheet go from the import dialog into the form's detail (a trailing
-    ''' empty row is dropped, empty cells come as "" and 0), Grabar stores them as one sheet and the
-    ''' form shows it back from the database; Buscar finds a service of it by its number, and
+    ''' empty row is dropped, empty cells come as "" and 0), Grabar, also after a click on a line,
+    ''' stores them as one sheet and the form shows it back from the database; Buscar finds a
+    ''' service of it by its number, and
     ''' Eliminar, confirmed, deletes the whole sheet.
     ''' </summary>
     <Fact>
@@ -47,6 +48,7 @@ Public Class PlanillasTests
             form.cmdNuevo.PerformClick()
             Pantallas.Llamar(form, "LinkLabel1_LinkClicked", form.LinkLabel1, New LinkLabelLinkClickedEventArgs(Nothing))
             Assert.Equal(2, form.dtDetalle.Rows.Count)
+            Pantallas.Clic(form.dgDetalle)
             form.Fecha3.Text = "01/03/2031"
             form.Fecha2.Text = "31/03/2031"
             form.cmdGrabar.PerformClick()
@@ -65,6 +67,22 @@ Public Class PlanillasTests
             form.cmdEliminar.PerformClick()
             Assert.Empty(p.Mensajes)
             Assert.Equal(0, CInt(Valor("SELECT COUNT(*) FROM SERVICIOFENNOBEX WHERE CODEMPRESA = " & EMPRESA)))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A workbook path in the import dialog that cannot be opened shows the error and lists no
+    ''' sheet; the dialog stays usable.
+    ''' </summary>
+    <Fact>
+    Public Sub PlanillaOrdenTrabajo_LibroQueNoSeAbre_AvisaSinListarHojas()
+        Using p As New Pantallas(EMPRESA)
+            Dim form As New Servicios.PlanillaOrdenTrabajo
+            form.Show()
+            form.TextBox1.Text = IO.Path.Combine(IO.Path.GetTempPath, "no-existe.xlsx")
+            Pantallas.Llamar(form, "TextBox1_Validated", form, EventArgs.Empty)
+            Assert.Equal(1, p.Mensajes.Count)
+            Assert.Equal(0, form.FlatComboBox1.Items.Count)
         End Using
     End Sub
 
