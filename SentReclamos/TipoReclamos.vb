@@ -161,7 +161,7 @@ Public Class TipoReclamos
         sql = "SELECT CODTIPORECLAMO FROM TIPORECLAMO " & _
             "WHERE CODEMPRESA = " & codigo & ""
 
-        ' Errors are swallowed, so a failed query returns an empty table.
+        ' Errors are shown, and a failed query returns an empty table.
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql

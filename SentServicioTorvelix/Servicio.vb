@@ -82,8 +82,7 @@ Public Class Servicio
             cmd.CommandText = sql
 
             da = New SqlClient.SqlDataAdapter(cmd)
-            ' Errors are swallowed here with no message. A failed query returns the table with no
-            ' rows, just as a company with no services does.
+            ' A failed query shows its error and returns the table with no rows.
             da.Fill(dtCodigo)
         Catch ex As Exception
             MsgBox(ex.ToString)

@@ -170,7 +170,7 @@ Public Class Tecnico
         sql = ""
         sql = "SELECT CODTECNICO FROM OTTECNICO WHERE CODEMPRESA = @CODEMPRESA"
 
-        ' Errors are swallowed, so a failed query returns an empty table.
+        ' Errors are shown, and a failed query returns an empty table.
         Try
             cmd.Connection = sqlc
             cmd.Transaction = Nothing
