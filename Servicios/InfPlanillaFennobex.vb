@@ -430,11 +430,11 @@ Public Class InfPlanillaFennobex
     End Sub
 
     ''' <summary>
-    ''' The title flag and order are fixed at 0 and 1. Only detalle depends on CheckBox1 (Detalle).
+    ''' The order is fixed at 1. The title flag follows FlatCheckBox1 and detalle CheckBox1 (Detalle).
     ''' </summary>
     Private Sub infPlanillaFennobex()
         Dim mTit As Byte
-        mTit = 0
+        If FlatCheckBox1.Checked Then mTit = 1
         Dim mOrden As Byte
         mOrden = 1
         Dim detalle As Byte

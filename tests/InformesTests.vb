@@ -170,7 +170,8 @@ Public Class InformesTests
         End Using
     End Sub
 
-    ''' <summary>The Detalle box alone chooses the detail or the summary per sheet.</summary>
+    ''' <summary>The Detalle box alone chooses the detail or the summary per sheet; the title box
+    ''' gives the title flag.</summary>
     <Fact>
     Public Sub InfPlanillaFennobex_DetalleSegunLaCasillaDetalle()
         Using p As New Pantallas
@@ -179,11 +180,11 @@ Public Class InformesTests
             Criterios(form.TextBox5, "8801", form.TextBox6, "8801", form.Fecha1, DESDE, form.Fecha2, HASTA)
             form.CheckBox1.Checked = False
             Dim ds As DataSet = Mostrar(form.cmdMostrar)
-            Assert.Equal("8801|2", Lista(ds.Tables("Planillas"), "CODPLANILLAFENNOBEX") & "|" & Lista(ds.Tables("Planillas"), "CANTIDAD"))
+            Assert.Equal("8801|2|1", Lista(ds.Tables("Planillas"), "CODPLANILLAFENNOBEX") & "|" & Lista(ds.Tables("Planillas"), "CANTIDAD") & "|" & Lista(ds.Tables("Encabezado"), "TITULO"))
             form.CheckBox1.Checked = True
             form.FlatCheckBox1.Checked = False
             ds = Mostrar(form.cmdMostrar)
-            Assert.Equal("880001,880010", Lista(ds.Tables("Planillas"), "NUMSERVICIO"))
+            Assert.Equal("880001,880010|0", Lista(ds.Tables("Planillas"), "NUMSERVICIO") & "|" & Lista(ds.Tables("Encabezado"), "TITULO"))
         End Using
     End Sub
 
