@@ -202,10 +202,11 @@ Partial Public Class ServicioTorvelix
     End Sub
     Private Sub EliminarMaterial()
         If Linea >= 0 Then
-            ' An empty TextBox12 means no material line is loaded, so the call only clears the
+            ' An empty TextBox12, or a product typed rather than loaded by a click on a line (which
+            ' sets estadoDetalle to 2), means no material line is loaded, so the call only clears the
             ' selection and returns without a prompt or refresh. UnSelect is wrapped because
             ' CurrentRowIndex can be -1 on an empty grid.
-            If TextBox12.Text = "" Then
+            If TextBox12.Text = "" Or estadoDetalle <> 2 Then
                 Try
                     Me.DgMaterial.UnSelect(Me.DgMaterial.CurrentRowIndex)
                 Catch ex As Exception

@@ -366,7 +366,7 @@ Partial Public Class ServicioTorvelix
 
 
         ' The text already typed in TextBox11 is passed as the initial search filter.
-        Buscar_Tabla("PRODUCTOS P INNER JOIN LINEA L ON P.CODLINEA = L.CODLINEA INNER JOIN RUBRO R ON P.CODRUBRO = R.CODRUBRO", "P.DESPRODUCTO", "P.CODPRODUCTO", "P.CODIGOBARRA", "Buscar Productos", "P.PRODUCTOACTIVO = 1 AND P.CODEMPRESA =", "", "", "RTRIM(L.DESLINEA)", "Linea", "RTRIM(R.DESRUBRO)", "Rubro", "", "", "", "", TextBox11.Text.Trim)
+        Buscar_Tabla("SERVICIOANTELL SA INNER JOIN TIPOCOMPROBANTE TC ON SA.CODCOMPROBANTE = TC.CODCOMPROBANTE INNER JOIN SUCURSAL S ON SA.CODSUCURSAL = S.CODSUCURSAL INNER JOIN OTTECNICO T ON SA.CODTECNICO = T.CODTECNICO", "RTRIM(SA.NOMBRECONFORMIDADCLIE)", "CODSERVICIO", "CAST(SA.NUMSERVICIO AS VARCHAR)", "Buscar Servicios de Torvelix", "SA.CODEMPRESA = ", "", "", "NUMSUCURSAL", "Sucursal", "CONVERT(VARCHAR(10), SA.FECHASERVICIO, 103)", "Fecha servicio", "SA.CERTIFICADOR", "Certificador", "", "", TextBox11.Text.Trim)
         ' A zero Campo_clave_tablas means nothing was chosen, so the current record is not
         ' replaced.
         If Campo_clave_tablas <> 0 Then

@@ -41,8 +41,9 @@ Public Class ServicioTorvelixTests
     ''' <summary>
     ''' As a user runs it: Nuevo (today's rate comes with the default currency), the header,
     ''' the voucher type's default material (the cable), a decoder with its serial, extra material
-    ''' and a withdrawn decoder; Grabar; the service shown again by browsing, its grids usable;
-    ''' modified and shown again; deleted, its serial back in stock.
+    ''' (a product typed but not added is not deleted for it) and a withdrawn decoder; Grabar; the
+    ''' service shown again by browsing, its grids usable; modified and shown again; deleted, its
+    ''' serial back in stock.
     ''' </summary>
     <Fact>
     Public Sub Servicio_SeGrabaSeMuestraSeModificaYSeElimina()
@@ -74,6 +75,8 @@ Public Class ServicioTorvelixTests
             Campo(form, form.TextBox12, "GRAMPA9")
             form.TxtMoneda5.Text = "4"
             Pantallas.Llamar(form, "AgregarMaterial")
+            Campo(form, form.TextBox12, "CABLE9")
+            Pantallas.Llamar(form, "borrar4_Click", form.borrar4, EventArgs.Empty)
             Campo(form, form.TextBox17, "DECO9")
             form.TxtMoneda11.Text = "1"
             Pantallas.Llamar(form, "AgregarDetalleRetirados")
@@ -180,6 +183,31 @@ Public Class ServicioTorvelixTests
             form.DGEquiposRetirados.Focus()
             Pantallas.Llamar(form, "_KeyDown", form, New KeyEventArgs(Keys.Control Or Keys.N))
             form.TextBox16.Focus()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' F9 searches the services of the company by the client's name; the one chosen (441102, of
+    ''' company 4411, while 441101 is shown) is loaded.
+    ''' </summary>
+    <Fact>
+    Public Sub F9_BuscaElServicioYLoMuestra()
+        Dim servicio As Long
+        For servicio = 441101 To 441102
+            Insertar("SERVICIOANTELL", "CODSERVICIO,NUMSERVICIO,CODEMPRESA,CODSUCURSAL,CODCOMPROBANTE,CODTECNICO,CODMONEDA,NOMBRECONFORMIDADCLIE,FECHASERVICIO,FECHACONFORMIDAD", servicio, servicio, 4411, 440901, 440901, 440901, 440901, "Cliente " & servicio, Date.Today, Date.Today)
+        Next
+        Using p As New Pantallas(4411)
+            p.Respuesta = Sub(f As Form)
+                              If TypeOf f Is Servicios.BuscadoresGrilla Then
+                                  CType(f, Servicios.BuscadoresGrilla).TextBox1.Text = "Cliente 441102"
+                                  CType(f, Servicios.BuscadoresGrilla).cmdAceptar.PerformClick()
+                              End If
+                          End Sub
+            Dim form As New Servicios.ServicioTorvelix
+            form.Show()
+            form.cmdPrimero.PerformClick()
+            Pantallas.Llamar(form, "_KeyDown", form, New KeyEventArgs(Keys.F9))
+            Assert.Equal("441102 Cliente 441102", form.TextBox14.Text & " " & form.TextBox3.Text)
         End Using
     End Sub
 
