@@ -533,14 +533,19 @@ Public Class Orden
     End Function
 
     Public Function DsRecorrerConsulta(ByVal condicion As String, ByVal codEmpresa As Long) As DataTable
+        dtConsulta = New DataTable("CONSULTA")
+        ser.Abrir(sqlc)
+        sql = "SELECT OT.* FROM ORDENTRABAJO OT WHERE OT.CODEMPRESA = @CODEMPRESA " & condicion & " ORDER BY OT.NUMORDENTRABAJO"
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql
+            cmd.Parameters.AddWithValue("@CODEMPRESA", codEmpresa)
             da = New SqlClient.SqlDataAdapter(cmd)
             da.Fill(dtConsulta)
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
+            cmd.Parameters.Clear()
             ser.Cerrar(sqlc)
         End Try
 

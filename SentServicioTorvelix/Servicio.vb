@@ -17,10 +17,9 @@ Public Class Servicio
 
     ''' <summary>
     ''' One DataTable per field is handed back to every caller, so the next call that clears it also
-    ''' empties a table a caller still holds. dtDetalle is shared by DsRecorrerDetalle,
-    ''' DsRecorrerDetalleRetirados and ExisteMaterialesComprobante. Rows.Clear keeps the columns, so
-    ''' Fill adds the next query's columns beside the old ones, and columns missing from the new
-    ''' query stay DBNull.
+    ''' empties a table a caller still holds. dtDetalle is shared by DsRecorrerDetalle and
+    ''' DsRecorrerDetalleRetirados, whose queries give the same columns; ExisteMaterialesComprobante
+    ''' fills a table of its own.
     ''' </summary>
     Dim dtCodigo As New DataTable("CODIGO")
     Dim dtDescripcion As New DataTable("MOVIMIENTO")
@@ -410,11 +409,12 @@ sql = " DECLARE @EMPRE NUMERIC(9), @SUCU NUMERIC(9), @MONEDAVENTA NUMERIC(9) " &
         Try
             cmd.Connection = sqlc
             cmd.CommandText = sql
-            ' On failure no message appears. The return is whatever dr last held, which is Nothing
+            ' On failure the error is shown. The return is whatever dr last held, which is Nothing
             ' on the first call. As with drDetalle, the caller must close the reader before the
             ' next command on sqlc.
             dr = cmd.ExecuteReader
         Catch ex As Exception
+            MsgBox(ex.ToString)
         Finally
         End Try
 
@@ -446,7 +446,7 @@ sql = " DECLARE @EMPRE NUMERIC(9), @SUCU NUMERIC(9), @MONEDAVENTA NUMERIC(9) " &
     End Function
     Public Function ExisteMaterialesComprobante(ByVal comprobante As Long, ByVal codigo_empresa As Long, ByVal cod_sucursal As Long) As DataTable
 
-        dtDetalle.Rows.Clear()
+        Dim dtMateriales As New DataTable("MATERIALES")
         ser.Abrir(sqlc)
         sql = ""
         ' Only products with stock above 0 at the given branch are listed. The join to IVA has no
@@ -470,14 +470,14 @@ sql = " DECLARE @EMPRE NUMERIC(9), @SUCU NUMERIC(9), @MONEDAVENTA NUMERIC(9) " &
             cmd.Connection = sqlc
             cmd.CommandText = sql
             da = New SqlClient.SqlDataAdapter(cmd)
-            da.Fill(dtDetalle)
+            da.Fill(dtMateriales)
 
         Catch ex As Exception
             MsgBox(ex.ToString)
         Finally
             ser.Cerrar(sqlc)
         End Try
-        Return (dtDetalle)
+        Return (dtMateriales)
     End Function
 
 

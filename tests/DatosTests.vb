@@ -137,8 +137,8 @@ Public Class DatosTests
 
     ''' <summary>
     ''' Work orders imported from a sheet (the columns PlanillaOrdenTrabajo builds): a new number is
-    ''' inserted with its service type looked up by name (code 1 too); the same number again updates
-    ''' that order.
+    ''' inserted with its service type looked up by name (code 1 too) and found by a condition; the
+    ''' same number again updates that order.
     ''' </summary>
     <Fact>
     Public Sub Orden_GrabaLasOrdenesDeLaPlanillaYLasLee()
@@ -155,6 +155,7 @@ Public Class DatosTests
         Assert.True(sent.Insertar(1, EMPRESA, 441901, " ", planilla, 441901, "441901", "0", "0", "0", "0", "0", Now))
         Assert.Equal(2, sent.DsRecorrerCodigo(EMPRESA).Rows.Count)
         Assert.Equal(1, CInt(Valor("SELECT CODTIPOSERV FROM ORDENTRABAJO WHERE NUMORDENTRABAJO = 'DT-OT-2'")))
+        Assert.Equal("Luis Datos", Lista(sent.DsRecorrerConsulta(" AND OT.NOMBRECLIENTE LIKE 'Luis%' ", EMPRESA), "NOMBRECLIENTE"))
         Dim codigo As Long = Valor("SELECT CODORDENTRABAJO FROM ORDENTRABAJO WHERE NUMORDENTRABAJO = 'DT-OT-1'")
         Dim fila As DataRow = sent.DsRecorrerDescripcion(codigo).Rows(0)
         Assert.Equal("DT1|DTC|441901|DTS|Tecnico Datos|Ana Datos|Sin senal|15/03/2031|15/03/2031|0", String.Join("|", fila("NUMSUCURSAL"), fila("NUMTIPOCOMPRO"), fila("CODTIPOSERV"), fila("NUMTIPOSERV"), fila("DESTECNICO"), fila("NOMBRECLIENTE"), fila("OBSERVACION"), fila("FECHARECLAMO"), fila("FECHACONTACTO"), fila("ESTADO")))
@@ -238,7 +239,8 @@ Public Class DatosTests
 
     ''' <summary>
     ''' The service screen's reads: header (once per detail line and extra material), detail lines
-    ''' in line order, extra materials, the indoor serials, and the open reader over the lines.
+    ''' in line order (kept when the voucher type's materials are read next), extra materials, the
+    ''' indoor serials, and the open reader over the lines.
     ''' </summary>
     <Fact>
     Public Sub Servicio_LeeCabeceraDetalleYMateriales()
@@ -256,7 +258,9 @@ Public Class DatosTests
         Dim cabecera As DataTable = sent.DsRecorrerDescripcion(441911, EMPRESA)
         Assert.Equal(2, cabecera.Rows.Count)
         Assert.Equal("441911|Tecnico Datos|DTC|DT1|DTM|20/03/2031|09:45", String.Join("|", cabecera.Rows(0)("NUMERO"), cabecera.Rows(0)("DESTECNICO"), cabecera.Rows(0)("NUMTIPOCOMPROBANTE"), cabecera.Rows(0)("NUMSUCURSAL"), cabecera.Rows(0)("NUMMONEDA"), cabecera.Rows(0)("FECSERVICIO"), CDate(cabecera.Rows(0)("HORASERVICIO")).ToString("HH:mm")))
-        Assert.Equal("DTX1,DTX2", Lista(sent.DsRecorrerDetalle(441911), "CODIGOBARRA"))
+        Dim detalle As DataTable = sent.DsRecorrerDetalle(441911)
+        sent.ExisteMaterialesComprobante(441901, EMPRESA, 441901)
+        Assert.Equal("DTX1,DTX2", Lista(detalle, "CODIGOBARRA"))
         Dim material As DataRow = sent.DsRecorrerMaterial(441911).Rows(0)
         Assert.Equal("DTX1 Cable 3", material("CODIGOBARRA") & " " & material("DESPRODUCTO") & " " & CDec(material("CANTIDAD")).ToString("0"))
         Assert.Equal("ESN-DT-9", Lista(sent.CargarIndoor(441911), "NUMSERIEINDOOR"))
